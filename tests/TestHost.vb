@@ -7,7 +7,8 @@ Imports System.Diagnostics
 ''' that stands for the Office add-in's.
 ''' </summary>
 Public Module TestHost
-    Public Const Port As Integer = 18765
+    ''' <summary>The port of the stand-in: the one App.config's SyravioApiUrl names.</summary>
+    Public ReadOnly Port As Integer = New Uri(Configuration.ConfigurationManager.AppSettings("SyravioApiUrl")).Port
     Private _backend As Process
 
     ''' <summary>Starts the backend stand-in once and waits until it answers.</summary>
