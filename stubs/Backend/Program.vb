@@ -1,12 +1,12 @@
 ' Stand-in for the backend API (auth server, copilot API and LiteLLM proxy) that the library calls.
 ' An HttpListener on 127.0.0.1 with the port from the first argument; in-memory stores seeded from
-' seed.json beside the program. Every class that implements IRouteGroup adds its routes at start.
+' seed.json (and seed.*.json) beside the program. Every class that implements IRouteGroup adds its routes at start.
 Imports System.Reflection
 
 Public Module Program
     Public Function Main(args As String()) As Integer
         Dim port = If(args.Length > 0, Integer.Parse(args(0)), 8765)
-        Store.Load(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "seed.json"))
+        Store.Load(AppDomain.CurrentDomain.BaseDirectory)
         Dim routes As New RouteTable()
         For Each t In Assembly.GetExecutingAssembly().GetTypes()
             If GetType(IRouteGroup).IsAssignableFrom(t) AndAlso Not t.IsInterface Then

@@ -5,8 +5,12 @@ Public Module Store
     Public ReadOnly Gate As New Object()
     Private _nextId As Integer = 1000
 
-    Public Sub Load(seedPath As String)
-        Data = JObject.Parse(File.ReadAllText(seedPath))
+    ''' <summary>Reads seed.json and every seed.*.json beside it (one per area of the API) into one store.</summary>
+    Public Sub Load(folder As String)
+        Data = New JObject()
+        For Each seedFile In Directory.GetFiles(folder, "seed*.json").OrderBy(Function(f) f, StringComparer.Ordinal)
+            Data.Merge(JObject.Parse(File.ReadAllText(seedFile)))
+        Next
     End Sub
 
     ''' <summary>The collection of that name, created empty when the seed has none.</summary>
