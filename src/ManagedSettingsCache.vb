@@ -61,7 +61,8 @@ Public Module ManagedSettingsCache
         If String.IsNullOrEmpty(path) OrElse Not System.IO.File.Exists(path) Then Return Nothing
         Try
             Dim raw = System.IO.File.ReadAllText(path, System.Text.Encoding.UTF8)
-            Dim wrapper = TryCast(JToken.Parse(raw), JObject)
+            ' The stamp is kept as its "o" text (not turned into a culture-formatted date) for TryParse below.
+            Dim wrapper = TryCast(JsonConvert.DeserializeObject(Of JToken)(raw, New JsonSerializerSettings With {.DateParseHandling = DateParseHandling.None}), JObject)
             If wrapper Is Nothing Then Return Nothing
             Dim value = wrapper("fetched_utc")
             If value Is Nothing Then Return Nothing
