@@ -6,10 +6,10 @@ cd "$(dirname "$0")/.."
 dotnet build tests/Tests.vbproj -nologo -v q
 dotnet build examples/HostExample/HostExample.vbproj -nologo -v q
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-data=$(mktemp -d)   # the library's per-user folders go here, not into the real profile
+data=$(mktemp -d)   # the per-user folders and Mono's registry go here, not into the real profile
 results="$data/results.xml"
 status=0
-XDG_DATA_HOME="$data" XDG_CONFIG_HOME="$data" MONO_REGISTRY_PATH="$data/registry" xvfb-run -a mono "$runner" tests/bin/Debug/net48/Tests.dll -noshadow -xml "$results" "$@" || status=$?
+XDG_DATA_HOME="$data" XDG_CONFIG_HOME="$data" HOME="$data" xvfb-run -a mono "$runner" tests/bin/Debug/net48/Tests.dll -noshadow -xml "$results" "$@" || status=$?
 python3 - "$results" <<'PY'
 import sys, xml.etree.ElementTree as ET
 a = ET.parse(sys.argv[1]).getroot().find("assembly")
