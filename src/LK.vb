@@ -626,6 +626,7 @@ Partial Public Class LK
     Public Const Drawer_Dock As String = "Drawer_Dock"
     Public Const Drawer_Detach As String = "Drawer_Detach"
     Public Const Drawer_Reattach As String = "Drawer_Reattach"
+    Public Const WebPane_InitFailed As String = "WebPane_InitFailed"
     ''' <summary>
     ''' The AudioRecordings picker keys are separate from the Recordings_ tab keys below and
     ''' from the Audio_ picker keys in the Common Folders region, so the same state can be

@@ -62,6 +62,8 @@ Partial Friend Class StringsEN
         ' Detach of a whole pane to a separate Office window.
         add("Drawer_Detach", "Separate window")
         add("Drawer_Reattach", "Back to the sidebar")
+        ' {0} is the error; {1} is used twice to put a blank line before the hint.
+        add("WebPane_InitFailed", "This pane could not start its web view: {0}{1}{1}Please ensure the WebView2 Runtime is installed.")
         ' Inline audio-recordings picker sheet (transcribe → insert at cursor).
         add("Drawer_AudioRecordings_PickerTitle", "Audio Recordings")
         add("Drawer_AudioRecordings_Empty", "No recordings yet.")
