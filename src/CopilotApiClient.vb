@@ -52,4 +52,34 @@ Public Class CopilotApiClient
         Return result
     End Function
 
+    ' ── Chat sessions (chat pane) ──
+
+    ''' <summary>POSTs a JSON body with the session's token; returns the answer's body, throws on a failed status.</summary>
+    Private Shared Async Function PostJsonAsync(pathAndQuery As String, payload As JObject, cancellationToken As CancellationToken) As Task(Of String)
+        Using request As New HttpRequestMessage(HttpMethod.Post, ClientUrl(pathAndQuery)) With {
+            .Content = New StringContent(payload.ToString(Formatting.None), Text.Encoding.UTF8, "application/json")}
+            request.Headers.Add("accept", "application/json")
+            Using response = Await AppSession.Auth.SendAuthenticatedRequestAsync(request, HttpCompletionOption.ResponseContentRead, cancellationToken)
+                Dim body = Await response.Content.ReadAsStringAsync()
+                If Not response.IsSuccessStatusCode Then
+                    Throw New HttpRequestException($"Copilot API error {CInt(response.StatusCode)}: {body}")
+                End If
+                Return body
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Creates a backend chat session for the flow.</summary>
+    Public Async Function CreateChatSessionAsync(flowId As String, title As String, Optional cancellationToken As CancellationToken = Nothing) As Task(Of ChatSessionDto)
+        Dim body = Await PostJsonAsync("/copilot/chat-sessions", New JObject From {{"flow_id", flowId}, {"title", title}}, cancellationToken)
+        Return JsonConvert.DeserializeObject(Of ChatSessionDto)(body)
+    End Function
+
+    ''' <summary>Stores a message of a chat session: the row <paramref name="rowId"/> takes the text, or,
+    ''' without a row id, the message is added.</summary>
+    Public Async Function SaveChatMessageAsync(sessionId As Integer, rowId As String, sender As String, text As String) As Task
+        Await PostJsonAsync("/copilot/chat-sessions/" & sessionId & "/messages",
+                            New JObject From {{"id", rowId}, {"sender", sender}, {"text", text}}, CancellationToken.None)
+    End Function
+
 End Class

@@ -58,7 +58,7 @@ Public Module SessionRegistry
         Return Nothing
     End Function
 
-    Private Function KeysMatch(a As Object, b As Object) As Boolean
+    Friend Function KeysMatch(a As Object, b As Object) As Boolean
         If ReferenceEquals(a, b) Then Return True
         If a Is Nothing OrElse b Is Nothing Then Return False
         ' Compare COM identity through IUnknown. Each GetIUnknownForObject adds a reference, which
