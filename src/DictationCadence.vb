@@ -32,9 +32,9 @@ End Class
 ''' </summary>
 Public Module DictationCadencePresets
     Private ReadOnly Presets As New Dictionary(Of DictationCadenceStep, (Token As String, Cadence As DictationCadence)) From {
-        {DictationCadenceStep.Seconds1, ("1s", New DictationCadence(1.0, 8.0, 3, 2))},
-        {DictationCadenceStep.Seconds2, ("2s", New DictationCadence(2.0, 12.0, 5, 3))},
-        {DictationCadenceStep.Seconds4, ("4s", New DictationCadence(4.0, 20.0, 8, 3))}
+        {DictationCadenceStep.Seconds1, ("faster", New DictationCadence(1.0, 8.0, 3, 2))},
+        {DictationCadenceStep.Seconds2, ("balanced", New DictationCadence(2.0, 12.0, 5, 3))},
+        {DictationCadenceStep.Seconds4, ("accurate", New DictationCadence(4.0, 20.0, 8, 3))}
     }
 
     Public Function [For](cadenceStep As DictationCadenceStep) As DictationCadence

@@ -93,3 +93,90 @@ Public Class AudioRecordingRepositoryTests
         AudioRecordingRepository.Delete(rec.Id)
     End Sub
 End Class
+
+Public Class DictationTests
+    ''' <summary>Waits for a modal dialog, closes it and returns its title and message.</summary>
+    Friend Shared Function CloseDialogWhenShown() As Task(Of String)
+        Return Task.Run(Function()
+                            For attempt = 1 To 200
+                                Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                                If dialog IsNot Nothing Then
+                                    Return CStr(dialog.Invoke(Function()
+                                                                  Dim message = dialog.Text & ": " & dialog.Controls.OfType(Of Label)().First().Text
+                                                                  dialog.Close()
+                                                                  Return message
+                                                              End Function))
+                                End If
+                                Thread.Sleep(50)
+                            Next
+                            Return Nothing
+                        End Function)
+    End Function
+
+    <Theory>
+    <InlineData(False, "Transcription_ErrSelectModel")>
+    <InlineData(True, "Transcription_ErrNoMic")>
+    Public Sub WithoutAModelOrAMicrophoneDictationShowsWhyAndStartsNothing(hasModel As Boolean, messageKey As String)
+        Dim saved = AppSession.LiteLLMTranscriptionModels
+        AppSession.LiteLLMTranscriptionModels = If(hasModel, New List(Of String) From {"transcribe-1"}, New List(Of String))
+        Try
+            Dim inserted As New List(Of String)
+            Dim message = CloseDialogWhenShown()
+            DictationManager.Start(New TestHost.HostContext(), AddressOf inserted.Add)
+            Assert.Equal(Loc.Get("Dictation_DialogTitle") & ": " & Loc.Get(messageKey), message.Result)
+            Assert.Empty(Application.OpenForms.OfType(Of DictationOverlay)())
+        Finally
+            AppSession.LiteLLMTranscriptionModels = saved
+        End Try
+    End Sub
+End Class
+
+Public Class AudioTranscriptionTests
+    Private Shared Async Function SignInAsync() As Task
+        TestHost.EnsureBackend()
+        Dim body = JObject.Parse(Await AppSession.Auth.LoginAsync("ada@example.test", "correct horse"))
+        AppSession.Auth.SetDirectLoginToken(body.Value(Of String)("access_token"), body.Value(Of String)("refresh_token"))
+    End Function
+
+    ''' <summary>Speech made by espeak-ng (a 22.05 kHz WAV, which the stand-in converts).</summary>
+    Friend Shared Function SpeechWav(text As String) As Byte()
+        Dim wavPath = Path.GetTempFileName()
+        Try
+            Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("espeak-ng", $"-w ""{wavPath}"" ""{text}""") With {.UseShellExecute = False})
+                p.WaitForExit()
+            End Using
+            Return File.ReadAllBytes(wavPath)
+        Finally
+            File.Delete(wavPath)
+        End Try
+    End Function
+
+    <Fact>
+    Public Async Function ARecordingIsTranscribedAndKeepsItsTextAndSegments() As Task
+        Await SignInAsync()
+        Dim rec = AudioRecordingRepositoryTests.SaveRecording(0, SpeechWav("hello world. open the window please."))
+        Dim result = Await AudioTranscriptionService.TranscribeWithSegmentsAsync(rec, New TestHost.HostContext With {.INI_LiteLLMTranscriptionModel = "transcribe-1"})
+        Assert.False(String.IsNullOrWhiteSpace(result.Text))
+        Assert.NotEmpty(result.Segments)
+        Assert.True(result.Segments(0).EndSec > result.Segments(0).StartSec)
+        Dim stored = AudioRecordingRepository.GetById(rec.Id)
+        Assert.Equal(result.Text, stored.Transcription)
+        Assert.Equal(result.Segments.Select(Function(s) s.Text), stored.Segments.Select(Function(s) s.Text))
+        AudioRecordingRepository.Delete(rec.Id)
+    End Function
+
+    <Fact>
+    Public Async Function WithoutAModelItFailsAndLeavesTheRecordingFreeForTheNextAttempt() As Task
+        Dim saved = AppSession.LiteLLMTranscriptionModels
+        AppSession.LiteLLMTranscriptionModels = New List(Of String)
+        Dim rec = AudioRecordingRepositoryTests.SaveRecording(0)
+        Try
+            For attempt = 1 To 2
+                Await Assert.ThrowsAsync(Of InvalidOperationException)(Function() AudioTranscriptionService.TranscribeAsync(rec, New TestHost.HostContext()))
+            Next
+        Finally
+            AppSession.LiteLLMTranscriptionModels = saved
+            AudioRecordingRepository.Delete(rec.Id)
+        End Try
+    End Function
+End Class

@@ -17,8 +17,11 @@ Public Class AudioTranscriptionRoutes
         Dim fields = ReadMultipart(ctx)
         Dim model As Byte() = Nothing
         Dim audio As Byte() = Nothing
-        If Not fields.TryGetValue("model", model) OrElse model.Length = 0 Then
-            ctx.Json(400, New JObject From {{"detail", "model is required"}})
+        Dim modelName = If(fields.TryGetValue("model", model), Encoding.UTF8.GetString(model), "")
+        Dim known = Store.Collection("curated_models").OfType(Of JObject)().Any(
+            Function(m) m.Value(Of String)("type") = "transcription" AndAlso m.Value(Of String)("id").EndsWith(":" & modelName))
+        If modelName = "" OrElse Not known Then
+            ctx.Json(400, New JObject From {{"detail", "Unknown transcription model: " & modelName}})
             Return
         End If
         Dim pcm As Short() = If(fields.TryGetValue("file", audio), ToMono16k(audio), Nothing)
