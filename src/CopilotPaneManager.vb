@@ -33,18 +33,20 @@ Public Class CopilotPaneManager
     Private Sub New()
     End Sub
 
-    ''' <summary>Shows the chat pane of <paramref name="window"/> (the host's active window; Nothing for a host with one).</summary>
-    Public Shared Sub Show(context As SharedContext.ISharedContext, Optional window As Object = Nothing)
+    ''' <summary>Shows the chat pane of <paramref name="window"/> (the host's active window; Nothing for a host
+    ''' with one) and returns its control (e.g. for SendUserMessageWithModel); Nothing without task panes.</summary>
+    Public Shared Function Show(context As SharedContext.ISharedContext, Optional window As Object = Nothing) As GeneralChatPaneControl
         AppSession.ResetAuthPromptCancellation()
         Dim entry = EnsureEntry(context, window)
-        If entry Is Nothing Then Return
+        If entry Is Nothing Then Return Nothing
         If entry.DetachedForm IsNot Nothing Then
             entry.DetachedForm.Activate()
         Else
             entry.Pane.Visible = True
         End If
         entry.Control.FocusInput()
-    End Sub
+        Return entry.Control
+    End Function
 
     ''' <summary>Hides the window's chat pane when it is visible, else shows it.</summary>
     Public Shared Sub Toggle(context As SharedContext.ISharedContext, Optional window As Object = Nothing)

@@ -123,6 +123,7 @@ Partial Public Class GeneralChatPaneControl
             Case "model"
                 Dim modelId = message.Value(Of String)("id")
                 _session.SelectedModelId = modelId
+                ' Not awaited: a failed switch is posted to the page by RefreshRuntimeAsync itself.
                 RefreshRuntimeAsync(modelId)
             Case "option"
                 SetOptionFromPage(message.Value(Of String)("name"), message.Value(Of Boolean)("value"))
@@ -139,6 +140,7 @@ Partial Public Class GeneralChatPaneControl
                     PostHostNotice(Loc.Get("Chat_EditPreview_Rejected"))
                 End If
             Case "mic"
+                ' Not awaited: the mic reports its outcome through its events.
                 _mic.ToggleAsync()
             Case "record.start" : _recordingBridge.HandleStart()
             Case "record.pause" : _recordingBridge.HandlePause()
@@ -171,6 +173,7 @@ Partial Public Class GeneralChatPaneControl
             If Not String.IsNullOrWhiteSpace(answer.OtherText) Then labels.Add(answer.OtherText.Trim())
             lines.Add(If(question Is Nothing, "", question.Text & " ") & String.Join(", ", labels))
         Next
+        ' Not awaited: the turn ends in the transcript like any other.
         RunTurnAsync(String.Join(vbLf, lines), answers, Nothing)
     End Sub
 
@@ -322,8 +325,8 @@ Partial Public Class GeneralChatPaneControl
                     "Chat_Question_Other", "Chat_Question_OtherPlaceholder", "Chat_Question_ComposerNotice",
                     "Chat_EditPreview_Title", "Chat_EditPreview_Intro", "Chat_EditPreview_Accept", "Chat_EditPreview_Reject",
                     "Chat_EditPreview_Before", "Chat_EditPreview_After", "Common_SignIn", "Common_SignOut",
-                    "Drawer_AudioRecordings", "RecordSheet_Recording", "RecordSheet_Paused", "RecordSheet_Stop",
-                    "RecordSheet_Cancel", "Chat_HistoryTitle"}
+                    "Recordings_DestNew", "Audio_RecordStart", "Audio_Pause", "Audio_Resume", "Audio_StopSave",
+                    "Audio_Cancel", "RecordSheet_Recording", "RecordSheet_Paused"}
         Return keys.ToDictionary(Function(k) k, Function(k) Loc.Get(k))
     End Function
 

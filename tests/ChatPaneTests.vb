@@ -195,9 +195,11 @@ Public Class ChatPaneTests
             Dim previous = SharedMethods.TaskPanes
             SharedMethods.TaskPanes = New Microsoft.Office.Tools.CustomTaskPaneCollection(host)
             Try
-                CopilotPaneManager.Show(context, first)
-                CopilotPaneManager.Show(context, second)
-                CopilotPaneManager.Show(context, first)
+                Dim firstPane = CopilotPaneManager.Show(context, first)
+                Dim secondPane = CopilotPaneManager.Show(context, second)
+                Assert.Same(firstPane, CopilotPaneManager.Show(context, first))
+                Assert.NotSame(firstPane, secondPane)
+                Assert.Same(second, secondPane.HostWindow)
                 Assert.Equal(2, SharedMethods.TaskPanes.Count)
             Finally
                 SharedMethods.TaskPanes = previous
