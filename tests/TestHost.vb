@@ -16,7 +16,7 @@ Public Module TestHost
         If _backend IsNot Nothing Then Return
         Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Backend.exe")
         _backend = Process.Start(New ProcessStartInfo("mono", $"""{exe}"" {Port}") With {.UseShellExecute = False})
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub(s, e) If Not _backend.HasExited Then _backend.Kill()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub(s, e) If Not _backend.HasExited Then _backend.Kill()
         For attempt = 1 To 100
             Try
                 Using client As New Net.Sockets.TcpClient("127.0.0.1", Port)
