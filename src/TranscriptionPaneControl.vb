@@ -103,9 +103,7 @@ Public Class TranscriptionPaneControl
         Dim all = AudioRecordingRepository.GetAll()
         _recordings.BeginUpdate()
         _recordings.Items.Clear()
-        For Each rec In all
-            _recordings.Items.Add(rec)
-        Next
+        _recordings.Items.AddRange(all.ToArray())
         _recordings.EndUpdate()
         If all.Count = 0 Then
             _status.Text = Loc.Get("Audio_EmptyState")

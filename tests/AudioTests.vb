@@ -95,7 +95,7 @@ Public Class AudioRecordingRepositoryTests
 End Class
 
 Public Class DictationTests
-    ''' <summary>Waits for a modal dialog, closes it and returns its title and message.</summary>
+    ''' <summary>Waits for a modal dialog, answers it with its first button and returns its title and message.</summary>
     Friend Shared Function CloseDialogWhenShown() As Task(Of String)
         Return Task.Run(Function()
                             For attempt = 1 To 200
@@ -103,7 +103,7 @@ Public Class DictationTests
                                 If dialog IsNot Nothing Then
                                     Return CStr(dialog.Invoke(Function()
                                                                   Dim message = dialog.Text & ": " & dialog.Controls.OfType(Of Label)().First().Text
-                                                                  dialog.Close()
+                                                                  DirectCast(dialog.AcceptButton, Button).PerformClick()
                                                                   Return message
                                                               End Function))
                                 End If
@@ -132,7 +132,7 @@ Public Class DictationTests
 End Class
 
 Public Class AudioTranscriptionTests
-    Private Shared Async Function SignInAsync() As Task
+    Friend Shared Async Function SignInAsync() As Task
         TestHost.EnsureBackend()
         Dim body = JObject.Parse(Await AppSession.Auth.LoginAsync("ada@example.test", "correct horse"))
         AppSession.Auth.SetDirectLoginToken(body.Value(Of String)("access_token"), body.Value(Of String)("refresh_token"))
@@ -179,4 +179,133 @@ Public Class AudioTranscriptionTests
             AudioRecordingRepository.Delete(rec.Id)
         End Try
     End Function
+End Class
+
+Public Class TranscriptionPaneTests
+    Private Shared Function Controls(Of T As Control)(root As Control) As List(Of T)
+        Dim found = root.Controls.OfType(Of T)().ToList()
+        For Each child As Control In root.Controls
+            found.AddRange(Controls(Of T)(child))
+        Next
+        Return found
+    End Function
+
+    Private Shared Function ButtonOf(pane As Control, key As String) As Button
+        Return Controls(Of Button)(pane).First(Function(b) b.Text = Loc.Get(key))
+    End Function
+
+    ''' <summary>
+    ''' The test thread as UI thread: work posted to it waits for PumpUntil. (Mono's
+    ''' WindowsFormsSynchronizationContext posts to the first thread that made one, which may be another test's.)
+    ''' </summary>
+    Private NotInheritable Class TestUiContext
+        Inherits SynchronizationContext
+        Public ReadOnly Posted As New Concurrent.ConcurrentQueue(Of Action)
+        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+            Posted.Enqueue(Sub() d(state))
+        End Sub
+    End Class
+
+    Private Shared Sub PumpUntil(condition As Func(Of Boolean))
+        Dim watch = Stopwatch.StartNew()
+        Dim work As Action = Nothing
+        While Not condition() AndAlso watch.Elapsed < TimeSpan.FromSeconds(15)
+            While DirectCast(SynchronizationContext.Current, TestUiContext).Posted.TryDequeue(work)
+                work()
+            End While
+            Application.DoEvents()
+            Thread.Sleep(20)
+        End While
+        Assert.True(condition(), "timed out")
+    End Sub
+
+    ''' <summary>Runs the test with a pane of its own in a shown window, the test thread as UI thread.</summary>
+    Private Shared Sub WithPane(test As Action(Of TranscriptionPaneControl))
+        Dim previous = SynchronizationContext.Current
+        Try
+            Using host As New Form With {.ClientSize = New Drawing.Size(420, 650)}, pane As New TranscriptionPaneControl(New TestHost.HostContext()) With {.Dock = DockStyle.Fill}
+                host.Controls.Add(pane)
+                host.Show()
+                ' Set after the controls, whose creation installs Mono's own context.
+                SynchronizationContext.SetSynchronizationContext(New TestUiContext())
+                test(pane)
+            End Using
+        Finally
+            SynchronizationContext.SetSynchronizationContext(previous)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheSelectedRecordingIsTranscribedShownWithItsTimesAndInserted()
+        AudioTranscriptionTests.SignInAsync().Wait()
+        Dim rec = AudioRecordingRepositoryTests.SaveRecording(0, AudioTranscriptionTests.SpeechWav("hello world"))
+        Dim inserted As String = Nothing
+        TranscriptionPaneHostOptions.InsertCallback = Sub(text) inserted = text
+        Try
+            WithPane(Sub(pane)
+                         Dim models = pane.RefreshModelsAsync()
+                         PumpUntil(Function() models.IsCompleted)
+                         Assert.Contains("transcribe-1", Controls(Of ComboBox)(pane)(0).Items.Cast(Of String)())
+                         ButtonOf(pane, "Mode_Transcribe").PerformClick()
+                         Dim segments = Controls(Of ListBox)(pane)(1)
+                         PumpUntil(Function() segments.Items.Count > 0)
+                         Dim stored = AudioRecordingRepository.GetById(rec.Id)
+                         Assert.Equal($"{stored.Segments(0).StartTimestamp} – {stored.Segments(0).EndTimestamp}   {stored.Segments(0).Text}", segments.Items(0))
+                         ButtonOf(pane, "Transcription_Insert").PerformClick()
+                         Assert.Equal(stored.Transcription, inserted)
+                     End Sub)
+        Finally
+            TranscriptionPaneHostOptions.InsertCallback = Nothing
+            AudioRecordingRepository.Delete(rec.Id)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheSelectedRecordingIsRenamedAndDeletedAfterConfirmation()
+        Dim rec = AudioRecordingRepositoryTests.SaveRecording(0)
+        WithPane(Sub(pane)
+                     Dim recordings = Controls(Of ListBox)(pane)(0)
+                     Assert.Equal(rec.Id, DirectCast(recordings.SelectedItem, AudioRecording).Id)
+                     Controls(Of TextBox)(pane).First(Function(box) Not box.Multiline).Text = "Interview"
+                     ButtonOf(pane, "Audio_Rename").PerformClick()
+                     Assert.Equal("Interview", AudioRecordingRepository.GetById(rec.Id).Title)
+                     Dim confirmation = DictationTests.CloseDialogWhenShown()
+                     ButtonOf(pane, "Audio_Delete").PerformClick()
+                     Assert.EndsWith(Loc.Get("Audio_DeleteConfirm"), confirmation.Result)
+                     Assert.Null(AudioRecordingRepository.GetById(rec.Id))
+                     Assert.DoesNotContain(recordings.Items.Cast(Of AudioRecording)(), Function(r) r.Id = rec.Id)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ThePaneIsToggledPerWindowInsideThatWindow()
+        Using first As New Form(), second As New Form()
+            Dim previous = SharedMethods.TaskPanes
+            SharedMethods.TaskPanes = New Microsoft.Office.Tools.CustomTaskPaneCollection(first)
+            Dim active As Form = first
+            TranscriptionPaneManager.ActiveWindowResolver = Function() active
+            Dim context As New TestHost.HostContext()
+            Try
+                TranscriptionPaneManager.Toggle(context)
+                Dim firstPane = TranscriptionPaneManager.Control
+                Assert.Same(first, firstPane.FindForm())
+                active = second
+                TranscriptionPaneManager.Toggle(context)
+                Assert.Same(second, TranscriptionPaneManager.Control.FindForm())
+                TranscriptionPaneManager.Toggle(context)
+                Assert.True(TranscriptionPaneManager.IsVisible)
+                active = first
+                TranscriptionPaneManager.Toggle(context)
+                Assert.False(TranscriptionPaneManager.IsVisible)
+                TranscriptionPaneManager.Toggle(context)
+                Assert.Same(firstPane, TranscriptionPaneManager.Control)
+                Assert.Equal(2, SharedMethods.TaskPanes.Count)
+            Finally
+                TranscriptionPaneManager.RemovePaneFor(first)
+                TranscriptionPaneManager.RemovePaneFor(second)
+                TranscriptionPaneManager.ActiveWindowResolver = Nothing
+                SharedMethods.TaskPanes = previous
+            End Try
+        End Using
+    End Sub
 End Class

@@ -24,13 +24,11 @@ Namespace Global.Microsoft.Office.Tools
         Private ReadOnly _frame As New Panel With {.Dock = DockStyle.Right, .Visible = False}
         Private _dock As Microsoft.Office.Core.MsoCTPDockPosition = Microsoft.Office.Core.MsoCTPDockPosition.msoCTPDockPositionRight
 
-        Public Event DockPositionChanged As EventHandler
-        Public Event VisibleChanged As EventHandler
+        Private _visible As Boolean
 
-        Friend Sub New(control As UserControl, title As String, host As Control)
-            Me.Control = control
-            Me.Title = title
-            Me.Window = host
+        Public Event DockPositionChanged As EventHandler
+
+        Friend Sub New(control As UserControl, host As Control)
             _host = host
             control.Dock = DockStyle.Fill
             _frame.Width = 300
@@ -38,19 +36,16 @@ Namespace Global.Microsoft.Office.Tools
             If _host IsNot Nothing Then _host.Controls.Add(_frame)
         End Sub
 
-        Public ReadOnly Property Control As UserControl
-        Public ReadOnly Property Title As String
-        Public ReadOnly Property Window As Object
         Public Property DockPositionRestrict As Microsoft.Office.Core.MsoCTPDockPositionRestrict
 
+        ''' <summary>The pane's own setting, also while its window is not shown.</summary>
         Public Property Visible As Boolean
             Get
-                Return _frame.Visible
+                Return _visible
             End Get
             Set(value As Boolean)
-                If _frame.Visible = value Then Return
+                _visible = value
                 _frame.Visible = value
-                RaiseEvent VisibleChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -90,7 +85,7 @@ Namespace Global.Microsoft.Office.Tools
         End Property
 
         Friend Sub Detach()
-            _frame.Visible = False
+            Visible = False
             If _host IsNot Nothing Then _host.Controls.Remove(_frame)
         End Sub
     End Class
@@ -109,7 +104,7 @@ Namespace Global.Microsoft.Office.Tools
         End Function
 
         Public Function Add(control As UserControl, title As String, window As Object) As CustomTaskPane
-            Dim pane As New CustomTaskPane(control, title, If(TryCast(window, Control), _host))
+            Dim pane As New CustomTaskPane(control, If(TryCast(window, Control), _host))
             _panes.Add(pane)
             Return pane
         End Function
