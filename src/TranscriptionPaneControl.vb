@@ -9,7 +9,7 @@ Public Class TranscriptionPaneControl
 
     Private ReadOnly _context As ISharedContext
     Private ReadOnly _models As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Dock = DockStyle.Fill}
-    Private ReadOnly _recordings As New ListBox With {.Dock = DockStyle.Fill, .IntegralHeight = False}
+    Private ReadOnly _recordings As New ListBox With {.Dock = DockStyle.Fill, .IntegralHeight = False, .FormattingEnabled = True}
     Private ReadOnly _title As New TextBox With {.Dock = DockStyle.Fill}
     Private ReadOnly _transcript As New TextBox With {.Multiline = True, .ScrollBars = ScrollBars.Vertical, .Dock = DockStyle.Fill}
     Private ReadOnly _segments As New ListBox With {.Dock = DockStyle.Fill, .IntegralHeight = False}
@@ -28,14 +28,14 @@ Public Class TranscriptionPaneControl
         Dim grid As New TableLayoutPanel With {.Dock = DockStyle.Fill, .ColumnCount = 2, .Padding = New Padding(BrandTheme.GapTight)}
         grid.ColumnStyles.Add(New ColumnStyle(SizeType.AutoSize))
         grid.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
-        AddRow(grid, SizeType.AutoSize, New Label With {.Text = Loc.Get("Dictation_ModelLabel"), .AutoSize = True, .Anchor = AnchorStyles.Left}, _models)
-        AddRow(grid, SizeType.AutoSize, ButtonRow(_recordButton, _transcribeButton, _deleteButton))
-        AddRow(grid, SizeType.Percent, _recordings)
-        AddRow(grid, SizeType.AutoSize, _renameButton, _title)
-        AddRow(grid, SizeType.Percent, _transcript)
-        AddRow(grid, SizeType.Percent, _segments)
-        AddRow(grid, SizeType.AutoSize, ButtonRow(_insertButton))
-        AddRow(grid, SizeType.AutoSize, _status)
+        AddRow(grid, New RowStyle(SizeType.AutoSize), New Label With {.Text = Loc.Get("Dictation_ModelLabel"), .AutoSize = True, .Anchor = AnchorStyles.Left}, _models)
+        AddRow(grid, New RowStyle(SizeType.AutoSize), ButtonRow(_recordButton, _transcribeButton, _deleteButton))
+        AddRow(grid, New RowStyle(SizeType.Absolute, 150), _recordings)
+        AddRow(grid, New RowStyle(SizeType.AutoSize), _renameButton, _title)
+        AddRow(grid, New RowStyle(SizeType.Percent, 100), _transcript)
+        AddRow(grid, New RowStyle(SizeType.Absolute, 130), _segments)
+        AddRow(grid, New RowStyle(SizeType.AutoSize), ButtonRow(_insertButton))
+        AddRow(grid, New RowStyle(SizeType.AutoSize), _status)
         Controls.Add(grid)
 
         AddHandler _recordings.Format, Sub(s, e)
@@ -56,8 +56,9 @@ Public Class TranscriptionPaneControl
         ReloadRecordings()
     End Sub
 
-    Private Shared Sub AddRow(grid As TableLayoutPanel, height As SizeType, ParamArray cells As Control())
-        grid.RowStyles.Add(If(height = SizeType.Percent, New RowStyle(SizeType.Percent, 33), New RowStyle(SizeType.AutoSize)))
+    ''' <summary>The lists have fixed heights: Mono's ListBox fails to paint when squeezed below one item.</summary>
+    Private Shared Sub AddRow(grid As TableLayoutPanel, height As RowStyle, ParamArray cells As Control())
+        grid.RowStyles.Add(height)
         For Each cell In cells
             grid.Controls.Add(cell)
         Next
