@@ -1,0 +1,57 @@
+' Stand-in for the backend's text-to-speech route (a LiteLLM speech model behind the copilot API):
+' the text is spoken by Debian's espeak-ng into a WAV, which lame turns into the MP3 that is returned.
+
+Imports System.Diagnostics
+
+Public Class AudioSpeechRoutes
+    Implements IRouteGroup
+
+    Public Sub Register(routes As RouteTable) Implements IRouteGroup.Register
+        routes.Add("POST", "/api/client/audio/speech", True, AddressOf SpeechAsync)
+    End Sub
+
+    Private Async Function SpeechAsync(ctx As RequestContext) As Task
+        Dim body = ctx.BodyJson()
+        Dim text = body.Value(Of String)("input")
+        Dim format = If(body.Value(Of String)("response_format"), "mp3")
+        If String.IsNullOrWhiteSpace(text) Then
+            ctx.Json(400, New JObject From {{"detail", New JObject From {{"error", "input is required"}}}})
+            Return
+        End If
+        If Not String.Equals(format, "mp3", StringComparison.OrdinalIgnoreCase) Then
+            ctx.Json(400, New JObject From {{"detail", New JObject From {{"error", "Unsupported response_format: " & format}}}})
+            Return
+        End If
+
+        Dim wav = Path.GetTempFileName()
+        Dim mp3 = Path.ChangeExtension(wav, ".mp3")
+        Try
+            Dim voice = body.Value(Of String)("voice")
+            Dim voiceArg = If(String.IsNullOrWhiteSpace(voice), "", $" -v ""{voice.Replace("""", "")}""")
+            Await RunAsync("espeak-ng", $"--stdin -w ""{wav}""{voiceArg}", text)
+            Await RunAsync("lame", $"--quiet ""{wav}"" ""{mp3}""", Nothing)
+            ctx.Bytes(200, "audio/mpeg", File.ReadAllBytes(mp3))
+        Catch ex As InvalidOperationException
+            ctx.Json(500, New JObject From {{"detail", New JObject From {{"error", ex.Message}}}})
+        Finally
+            File.Delete(wav)
+            File.Delete(mp3)
+        End Try
+    End Function
+
+    ''' <summary>Runs a program to its end with the given standard input; a non-zero exit throws with its error output.</summary>
+    Private Shared Async Function RunAsync(program As String, arguments As String, input As String) As Task
+        Dim info As New ProcessStartInfo(program, arguments) With {
+            .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardError = True}
+        Using proc = Process.Start(info)
+            If input IsNot Nothing Then
+                Dim data = Encoding.UTF8.GetBytes(input)
+                Await proc.StandardInput.BaseStream.WriteAsync(data, 0, data.Length)
+            End If
+            proc.StandardInput.Close()
+            Dim errors = Await proc.StandardError.ReadToEndAsync()
+            proc.WaitForExit()
+            If proc.ExitCode <> 0 Then Throw New InvalidOperationException($"{program} failed ({proc.ExitCode}): {errors.Trim()}")
+        End Using
+    End Function
+End Class

@@ -1,0 +1,132 @@
+Public Class ReadAloudTests
+    <Theory>
+    <InlineData("Hello there. How are you? Fine!", "0:Hello there.|13:How are you?|26:Fine!")>
+    <InlineData("  Pi is 3.14 today." & vbCrLf & vbCrLf & "Next line", "2:Pi is 3.14 today.|23:Next line")>
+    <InlineData("He said ""Stop!"" Then (he left.) End", "0:He said ""Stop!""|16:Then (he left.)|32:End")>
+    <InlineData(" ...  ", "1:...")>
+    <InlineData("", "")>
+    <InlineData(Nothing, "")>
+    Public Sub SplitsSentencesWithTheirOffsetsInTheText(text As String, expected As String)
+        Dim segments = SentenceSplitter.Split(text)
+        Assert.Equal(expected, String.Join("|", segments.Select(Function(s) s.Start & ":" & s.Text)))
+        For Each segment In segments
+            Assert.Equal(segment.Text, text.Substring(segment.Start, segment.Length))
+            Assert.Equal(segments.ToList().IndexOf(segment), segment.Index)
+        Next
+    End Sub
+
+    Private Shared Function Sentences(count As Integer) As IReadOnlyList(Of SentenceSegment)
+        Return SentenceSplitter.Split(String.Join(" ", Enumerable.Range(0, count).Select(Function(i) $"Sentence {i}.")))
+    End Function
+
+    <Fact>
+    Public Sub PipelinePlaysInOrderWithinItsBoundsWhenSynthesesFinishOutOfOrder()
+        Dim segments = Sentences(7)
+        Dim running = 0, mostRunning = 0, played As New List(Of Integer), tooFarAhead As New List(Of Integer)
+        Dim options As New SentencePlaybackOptions With {.MaxConcurrentSyntheses = 2, .Lookahead = 3}
+        Dim synthesize = Async Function(segment As SentenceSegment, token As CancellationToken) As Task(Of Byte())
+                             Dim now = Interlocked.Increment(running)
+                             SyncLock played
+                                 mostRunning = Math.Max(mostRunning, now)
+                                 If segment.Index > played.Count + options.Lookahead Then tooFarAhead.Add(segment.Index)
+                             End SyncLock
+                             ' Later sentences finish sooner.
+                             Await Task.Delay((segments.Count - segment.Index) * 15, token)
+                             Interlocked.Decrement(running)
+                             Return New Byte() {CByte(segment.Index)}
+                         End Function
+        Dim play = Function(segment As SentenceSegment, audio As Byte(), token As CancellationToken) As Task
+                       Assert.Equal(segment.Index, CInt(audio(0)))
+                       SyncLock played
+                           played.Add(segment.Index)
+                       End SyncLock
+                       Return Task.Delay(5, token)
+                   End Function
+        Dim reports As New List(Of ReadAloudProgress)
+        Using pipeline As New SentencePlaybackPipeline(segments, synthesize, play, AddressOf reports.Add, options)
+            Dim final = pipeline.RunAsync(CancellationToken.None).Result
+            Assert.Equal(ReadAloudState.Finished, final.State)
+            Assert.Equal(ReadAloudState.Finished, pipeline.State)
+            Assert.True(pipeline.Elapsed > TimeSpan.Zero)
+        End Using
+        Assert.Equal(Enumerable.Range(0, 7), played)
+        Assert.Equal(2, mostRunning)
+        Assert.Empty(tooFarAhead)
+        Assert.Equal(Enumerable.Range(0, 7), reports.Where(Function(r) r.State = ReadAloudState.Playing).Select(Function(r) r.SentenceIndex))
+        Assert.Equal(segments(3).Start, reports.First(Function(r) r.SentenceIndex = 3).SentenceStart)
+    End Sub
+
+    ''' <summary>A pipeline over three sentences whose synthesis is instant and whose playback lasts until
+    ''' the sentence is released (or cancelled); played records each sentence as it starts.</summary>
+    Private Shared Function HeldPipeline(played As List(Of Integer), release As SemaphoreSlim, options As SentencePlaybackOptions,
+                                         Optional failAt As Integer = -1) As SentencePlaybackPipeline
+        Return New SentencePlaybackPipeline(
+            Sentences(3),
+            Function(segment, token)
+                If segment.Index = failAt Then Return Task.FromException(Of Byte())(New InvalidOperationException("speech failed"))
+                Return Task.FromResult(New Byte() {1})
+            End Function,
+            Async Function(segment, audio, token)
+                SyncLock played
+                    played.Add(segment.Index)
+                End SyncLock
+                Await release.WaitAsync(token)
+            End Function,
+            Nothing, options)
+    End Function
+
+    Private Shared Sub WaitUntil(condition As Func(Of Boolean))
+        For attempt = 1 To 200
+            If condition() Then Return
+            Thread.Sleep(25)
+        Next
+        Throw New TimeoutException()
+    End Sub
+
+    <Fact>
+    Public Sub PipelineStopsTheSentenceBeingPlayed()
+        Dim played As New List(Of Integer)
+        Using release As New SemaphoreSlim(0), pipeline = HeldPipeline(played, release, New SentencePlaybackOptions())
+            Dim run = pipeline.RunAsync(CancellationToken.None)
+            WaitUntil(Function() played.Count = 1)
+            pipeline.Stop()
+            Assert.True(run.Wait(5000))
+            Assert.Equal(ReadAloudState.Stopped, run.Result.State)
+            Assert.Equal(0, run.Result.SentenceIndex)
+        End Using
+        Assert.Equal({0}, played)
+    End Sub
+
+    <Fact>
+    Public Sub PipelineReportsTheFailedSynthesisAfterPlayingTheSentencesBeforeIt()
+        Dim played As New List(Of Integer)
+        Using release As New SemaphoreSlim(10), pipeline = HeldPipeline(played, release, New SentencePlaybackOptions(), failAt:=1)
+            Dim final = pipeline.RunAsync(CancellationToken.None).Result
+            Assert.Equal(ReadAloudState.Failed, final.State)
+            Assert.Equal("speech failed", final.ErrorMessage)
+            Assert.Equal(1, final.SentenceIndex)
+        End Using
+        Assert.Equal({0}, played)
+    End Sub
+
+    <Fact>
+    Public Sub PipelinePausesThroughTheDelegatesAndHoldsTheNextSentenceUntilResumed()
+        Dim played As New List(Of Integer), calls As New List(Of String)
+        Dim options As New SentencePlaybackOptions With {.PausePlayback = Sub() calls.Add("pause"), .ResumePlayback = Sub() calls.Add("resume")}
+        Using release As New SemaphoreSlim(0), pipeline = HeldPipeline(played, release, options)
+            Dim run = pipeline.RunAsync(CancellationToken.None)
+            WaitUntil(Function() played.Count = 1)
+            pipeline.Pause()
+            Assert.True(pipeline.IsPaused)
+            Assert.Equal(ReadAloudState.Paused, pipeline.State)
+            release.Release()
+            Thread.Sleep(200)
+            Assert.Equal({0}, played)
+            pipeline.Resume()
+            release.Release(2)
+            Assert.Equal(ReadAloudState.Finished, run.Result.State)
+        End Using
+        Assert.Equal({0, 1, 2}, played)
+        Assert.Equal({"pause", "resume"}, calls)
+    End Sub
+End Class
