@@ -130,3 +130,124 @@ Public Class ReadAloudTests
         Assert.Equal({"pause", "resume"}, calls)
     End Sub
 End Class
+
+''' <summary>Read aloud as the host starts it: ReadAloudService, the window, the playback service and the stand-in's speech.</summary>
+Public Class ReadAloudServiceTests
+    Private Shared _ui As SynchronizationContext
+
+    ''' <summary>Runs the library's UI thread on a thread of its own that pumps messages, as the host's does.</summary>
+    Private Shared Sub UseOwnUiThread()
+        If _ui Is Nothing Then
+            Dim ready As New ManualResetEventSlim()
+            Dim pump As New Thread(Sub()
+                                       UiThread.Initialize()
+                                       _ui = SynchronizationContext.Current
+                                       ready.Set()
+                                       Application.Run()
+                                   End Sub) With {.IsBackground = True}
+            pump.SetApartmentState(ApartmentState.STA)
+            pump.Start()
+            ready.Wait()
+        End If
+        _ui.Send(Sub(state) UiThread.Initialize(), Nothing)
+    End Sub
+
+    Private Shared Sub SignIn()
+        TestHost.EnsureBackend()
+        If AppSession.Auth.IsAuthenticated Then Return
+        Dim answer = JObject.Parse(AppSession.Auth.LoginAsync("ada@example.test", "correct horse").Result)
+        AppSession.Auth.SetDirectLoginToken(answer.Value(Of String)("access_token"), answer.Value(Of String)("refresh_token"))
+    End Sub
+
+    Private Shared Function OpenForm(title As String) As Form
+        Return Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.Text = title)
+    End Function
+
+    Private Shared Function LabelTexts(form As Form) As List(Of String)
+        Return DirectCast(form.Invoke(Function() Descendants(form).OfType(Of Label)().Select(Function(l) l.Text).ToList()), List(Of String))
+    End Function
+
+    Private Shared Iterator Function Descendants(parent As Control) As IEnumerable(Of Control)
+        For Each child As Control In parent.Controls
+            Yield child
+            For Each grandChild In Descendants(child)
+                Yield grandChild
+            Next
+        Next
+    End Function
+
+    Private Shared Sub WaitUntil(condition As Func(Of Boolean))
+        For attempt = 1 To 400
+            If condition() Then Return
+            Thread.Sleep(50)
+        Next
+        Throw New TimeoutException()
+    End Sub
+
+    <Fact>
+    Public Sub ToggleWithoutTextReportsNoText()
+        Dim result = ReadAloudService.ToggleReadAloudAsync(New HostContext(), " " & vbCrLf & vbTab).Result
+        Assert.Equal(ReadAloudStatus.NoText, result.Status)
+        Assert.Equal(Loc.Get("ReadAloud_NoText"), result.Message)
+        Assert.False(ReadAloudManager.IsActive)
+    End Sub
+
+    <Fact>
+    Public Sub ToggleWithoutATextToSpeechModelReportsNoModel()
+        ' Signed out, the models are forgotten; the sign-in dialog is closed unanswered.
+        TestHost.EnsureBackend()
+        AppSession.SignOutAsync().Wait()
+        Dim closer = Task.Run(Sub()
+                                  WaitUntil(Function() OpenForm(Loc.Get("Login_Title")) IsNot Nothing)
+                                  Dim login = OpenForm(Loc.Get("Login_Title"))
+                                  login.Invoke(New Action(AddressOf login.Close))
+                              End Sub)
+        Try
+            Dim result = ReadAloudService.ToggleReadAloudAsync(New HostContext(), "Read this.").Result
+            Assert.True(ReadAloudStatus.NoModel = result.Status, result.Message)
+            Assert.Equal(Loc.Get("ReadAloud_NoModel"), result.Message)
+            Assert.False(ReadAloudManager.IsActive)
+            closer.Wait()
+        Finally
+            AppSession.ResetAuthPromptCancellation()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ToggleOpensTheWindowWhichShowsTheFailedPlaybackAndASecondToggleStops()
+        SignIn()
+        UseOwnUiThread()
+        Dim context As New HostContext()
+        Dim started = ReadAloudService.ToggleReadAloudAsync(context, "  First sentence. Second one!  ").Result
+        Assert.Equal(ReadAloudStatus.Started, started.Status)
+        Assert.True(ReadAloudManager.IsActive)
+        Assert.Equal("speech-1", context.INI_LiteLLMTextToSpeechModel)
+
+        ' The first sentence is synthesized by the stand-in; its playback fails, as no audio device exists here.
+        Dim failedPrefix = String.Format(Loc.Get("ReadAloud_ErrorPrefix"), "")
+        WaitUntil(Function()
+                      Dim window = OpenForm(Loc.Get("ReadAloud_WindowTitle"))
+                      Return window IsNot Nothing AndAlso LabelTexts(window).Any(Function(t) t.StartsWith(failedPrefix) AndAlso t.Length > failedPrefix.Length)
+                  End Function)
+        Assert.Contains(Loc.Get("ReadAloud_StatusFailed"), LabelTexts(OpenForm(Loc.Get("ReadAloud_WindowTitle"))))
+        Dim final = TextToSpeechPlaybackService.LastProgress
+        Assert.Equal(ReadAloudState.Failed, final.State)
+        Assert.Equal(0, final.SentenceIndex)
+        Assert.False(String.IsNullOrEmpty(final.ErrorMessage))
+
+        Dim stopped = ReadAloudService.ToggleReadAloudAsync(context, "").Result
+        Assert.Equal(ReadAloudStatus.Stopped, stopped.Status)
+        Assert.False(ReadAloudManager.IsActive)
+        WaitUntil(Function() OpenForm(Loc.Get("ReadAloud_WindowTitle")) Is Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub TheStandInSynthesizesASentenceAsMp3()
+        SignIn()
+        Dim audio = LiteLLMTextToSpeechClient.GenerateSpeechAsync("Hello from the test.", "speech-1").Result
+        ' An MPEG audio frame starts with eleven set bits.
+        Assert.True(audio.Length > 1000)
+        Assert.Equal(&HFF, CInt(audio(0)))
+        Assert.Equal(&HE0, audio(1) And &HE0)
+    End Sub
+End Class
