@@ -1,0 +1,182 @@
+Public Class DictationCadenceTests
+    <Theory>
+    <InlineData(DictationCadenceStep.Seconds1)>
+    <InlineData(DictationCadenceStep.Seconds2)>
+    <InlineData(DictationCadenceStep.Seconds4)>
+    Public Sub AStepSurvivesItsStoredToken(cadenceStep As DictationCadenceStep)
+        Assert.Equal(cadenceStep, DictationCadencePresets.ParseStep(DictationCadencePresets.ToToken(cadenceStep)))
+    End Sub
+
+    <Theory>
+    <InlineData(Nothing)>
+    <InlineData("")>
+    <InlineData("every-9s")>
+    Public Sub ABlankOrUnknownTokenFallsBackToTheBalancedStep(token As String)
+        Assert.Equal(DictationCadenceStep.Seconds2, DictationCadencePresets.ParseStep(token))
+        Assert.Same(DictationCadencePresets.For(DictationCadenceStep.Medium), DictationCadencePresets.For(DictationCadencePresets.ParseStep(token)))
+    End Sub
+End Class
+
+Public Class OrderedTranscriptionPipelineTests
+    <Fact>
+    Public Async Function EmitsTextsInSubmissionOrderWhenLaterChunksFinishFirstAndDrains() As Task
+        Dim releaseFirst As New TaskCompletionSource(Of String)()
+        Dim emitted As New List(Of String)
+        Dim pipeline As New OrderedTranscriptionPipeline(3,
+            Function(chunk) If(chunk(0) = 0, releaseFirst.Task, Task.FromResult("chunk" & chunk(0))),
+            Sub(text) emitted.Add(text))
+        For i As Byte = 0 To 2
+            pipeline.Submit({i})
+        Next
+        Await Task.Delay(200)
+        Assert.Empty(emitted)
+        releaseFirst.SetResult("chunk0")
+        Await pipeline.DrainAsync()
+        Assert.Equal({"chunk0", "chunk1", "chunk2"}, emitted)
+    End Function
+
+    <Fact>
+    Public Async Function AFailedChunkHoldsBackNothingAndNoMoreRunAtOnceThanAllowed() As Task
+        Dim running = 0, most = 0
+        Dim emitted As New List(Of String)
+        Dim pipeline As New OrderedTranscriptionPipeline(2,
+            Async Function(chunk)
+                most = Math.Max(most, Interlocked.Increment(running))
+                Await Task.Delay(50)
+                Interlocked.Decrement(running)
+                If chunk(0) = 1 Then Throw New InvalidOperationException("upload failed")
+                Return "chunk" & chunk(0)
+            End Function,
+            Sub(text) emitted.Add(text))
+        For i As Byte = 0 To 4
+            pipeline.Submit({i})
+        Next
+        Await pipeline.DrainAsync()
+        Assert.Equal({"chunk0", "chunk2", "chunk3", "chunk4"}, emitted)
+        Assert.Equal(2, most)
+    End Function
+End Class
+
+Public Class AudioRecordingRepositoryTests
+    ''' <summary>A saved recording of the given age (minutes before now) with a small WAV beside it.</summary>
+    Friend Shared Function SaveRecording(minutesAgo As Integer, Optional wav As Byte() = Nothing) As AudioRecording
+        Dim rec As New AudioRecording With {.Id = AudioRecordingRepository.NewId(), .CreatedAtUtc = DateTime.UtcNow.AddMinutes(-minutesAgo), .DurationMs = 1500}
+        AudioRecordingRepository.EnsureFolder()
+        rec.FilePath = AudioRecordingRepository.GetWavPath(rec.Id)
+        File.WriteAllBytes(rec.FilePath, If(wav, New Byte(63) {}))
+        AudioRecordingRepository.Save(rec)
+        Return rec
+    End Function
+
+    <Fact>
+    Public Sub SavesListsNewestFirstRenamesAndDeletes()
+        Dim older = SaveRecording(30)
+        Dim newer = SaveRecording(5)
+        Dim ids = AudioRecordingRepository.GetAll().Select(Function(r) r.Id).ToList()
+        Assert.True(ids.IndexOf(newer.Id) >= 0 AndAlso ids.IndexOf(newer.Id) < ids.IndexOf(older.Id))
+
+        AudioRecordingRepository.Rename(older.Id, "Team meeting")
+        Assert.Equal("Team meeting", AudioRecordingRepository.GetById(older.Id).DisplayTitle)
+
+        AudioRecordingRepository.Delete(older.Id)
+        Assert.Null(AudioRecordingRepository.GetById(older.Id))
+        Assert.False(File.Exists(older.FilePath))
+        Assert.DoesNotContain(AudioRecordingRepository.GetAll(), Function(r) r.Id = older.Id)
+        AudioRecordingRepository.Delete(newer.Id)
+    End Sub
+
+    <Fact>
+    Public Sub ARecordWhoseAudioIsGoneIsNotListed()
+        Dim rec = SaveRecording(1)
+        File.Delete(rec.FilePath)
+        Assert.DoesNotContain(AudioRecordingRepository.GetAll(), Function(r) r.Id = rec.Id)
+        AudioRecordingRepository.Delete(rec.Id)
+    End Sub
+End Class
+
+Public Class DictationTests
+    ''' <summary>Waits for a modal dialog, closes it and returns its title and message.</summary>
+    Friend Shared Function CloseDialogWhenShown() As Task(Of String)
+        Return Task.Run(Function()
+                            For attempt = 1 To 200
+                                Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
+                                If dialog IsNot Nothing Then
+                                    Return CStr(dialog.Invoke(Function()
+                                                                  Dim message = dialog.Text & ": " & dialog.Controls.OfType(Of Label)().First().Text
+                                                                  dialog.Close()
+                                                                  Return message
+                                                              End Function))
+                                End If
+                                Thread.Sleep(50)
+                            Next
+                            Return Nothing
+                        End Function)
+    End Function
+
+    <Theory>
+    <InlineData(False, "Transcription_ErrSelectModel")>
+    <InlineData(True, "Transcription_ErrNoMic")>
+    Public Sub WithoutAModelOrAMicrophoneDictationShowsWhyAndStartsNothing(hasModel As Boolean, messageKey As String)
+        Dim saved = AppSession.LiteLLMTranscriptionModels
+        AppSession.LiteLLMTranscriptionModels = If(hasModel, New List(Of String) From {"transcribe-1"}, New List(Of String))
+        Try
+            Dim inserted As New List(Of String)
+            Dim message = CloseDialogWhenShown()
+            DictationManager.Start(New TestHost.HostContext(), AddressOf inserted.Add)
+            Assert.Equal(Loc.Get("Dictation_DialogTitle") & ": " & Loc.Get(messageKey), message.Result)
+            Assert.Empty(Application.OpenForms.OfType(Of DictationOverlay)())
+        Finally
+            AppSession.LiteLLMTranscriptionModels = saved
+        End Try
+    End Sub
+End Class
+
+Public Class AudioTranscriptionTests
+    Private Shared Async Function SignInAsync() As Task
+        TestHost.EnsureBackend()
+        Dim body = JObject.Parse(Await AppSession.Auth.LoginAsync("ada@example.test", "correct horse"))
+        AppSession.Auth.SetDirectLoginToken(body.Value(Of String)("access_token"), body.Value(Of String)("refresh_token"))
+    End Function
+
+    ''' <summary>Speech made by espeak-ng (a 22.05 kHz WAV, which the stand-in converts).</summary>
+    Friend Shared Function SpeechWav(text As String) As Byte()
+        Dim wavPath = Path.GetTempFileName()
+        Try
+            Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("espeak-ng", $"-w ""{wavPath}"" ""{text}""") With {.UseShellExecute = False})
+                p.WaitForExit()
+            End Using
+            Return File.ReadAllBytes(wavPath)
+        Finally
+            File.Delete(wavPath)
+        End Try
+    End Function
+
+    <Fact>
+    Public Async Function ARecordingIsTranscribedAndKeepsItsTextAndSegments() As Task
+        Await SignInAsync()
+        Dim rec = AudioRecordingRepositoryTests.SaveRecording(0, SpeechWav("hello world. open the window please."))
+        Dim result = Await AudioTranscriptionService.TranscribeWithSegmentsAsync(rec, New TestHost.HostContext With {.INI_LiteLLMTranscriptionModel = "transcribe-1"})
+        Assert.False(String.IsNullOrWhiteSpace(result.Text))
+        Assert.NotEmpty(result.Segments)
+        Assert.True(result.Segments(0).EndSec > result.Segments(0).StartSec)
+        Dim stored = AudioRecordingRepository.GetById(rec.Id)
+        Assert.Equal(result.Text, stored.Transcription)
+        Assert.Equal(result.Segments.Select(Function(s) s.Text), stored.Segments.Select(Function(s) s.Text))
+        AudioRecordingRepository.Delete(rec.Id)
+    End Function
+
+    <Fact>
+    Public Async Function WithoutAModelItFailsAndLeavesTheRecordingFreeForTheNextAttempt() As Task
+        Dim saved = AppSession.LiteLLMTranscriptionModels
+        AppSession.LiteLLMTranscriptionModels = New List(Of String)
+        Dim rec = AudioRecordingRepositoryTests.SaveRecording(0)
+        Try
+            For attempt = 1 To 2
+                Await Assert.ThrowsAsync(Of InvalidOperationException)(Function() AudioTranscriptionService.TranscribeAsync(rec, New TestHost.HostContext()))
+            Next
+        Finally
+            AppSession.LiteLLMTranscriptionModels = saved
+            AudioRecordingRepository.Delete(rec.Id)
+        End Try
+    End Function
+End Class
