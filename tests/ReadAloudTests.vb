@@ -44,7 +44,7 @@ Public Class ReadAloudTests
                    End Function
         Dim reports As New List(Of ReadAloudProgress)
         Using pipeline As New SentencePlaybackPipeline(segments, synthesize, play, AddressOf reports.Add, options)
-            Dim final = pipeline.RunAsync(CancellationToken.None).Result
+            Dim final = Task.Run(Function() pipeline.RunAsync(CancellationToken.None)).Result
             Assert.Equal(ReadAloudState.Finished, final.State)
             Assert.Equal(ReadAloudState.Finished, pipeline.State)
             Assert.True(pipeline.Elapsed > TimeSpan.Zero)
@@ -87,7 +87,7 @@ Public Class ReadAloudTests
     Public Sub PipelineStopsTheSentenceBeingPlayed()
         Dim played As New List(Of Integer)
         Using release As New SemaphoreSlim(0), pipeline = HeldPipeline(played, release, New SentencePlaybackOptions())
-            Dim run = pipeline.RunAsync(CancellationToken.None)
+            Dim run = Task.Run(Function() pipeline.RunAsync(CancellationToken.None))
             WaitUntil(Function() played.Count = 1)
             pipeline.Stop()
             Assert.True(run.Wait(5000))
@@ -101,7 +101,7 @@ Public Class ReadAloudTests
     Public Sub PipelineReportsTheFailedSynthesisAfterPlayingTheSentencesBeforeIt()
         Dim played As New List(Of Integer)
         Using release As New SemaphoreSlim(10), pipeline = HeldPipeline(played, release, New SentencePlaybackOptions(), failAt:=1)
-            Dim final = pipeline.RunAsync(CancellationToken.None).Result
+            Dim final = Task.Run(Function() pipeline.RunAsync(CancellationToken.None)).Result
             Assert.Equal(ReadAloudState.Failed, final.State)
             Assert.Equal("speech failed", final.ErrorMessage)
             Assert.Equal(1, final.SentenceIndex)
@@ -114,7 +114,7 @@ Public Class ReadAloudTests
         Dim played As New List(Of Integer), calls As New List(Of String)
         Dim options As New SentencePlaybackOptions With {.PausePlayback = Sub() calls.Add("pause"), .ResumePlayback = Sub() calls.Add("resume")}
         Using release As New SemaphoreSlim(0), pipeline = HeldPipeline(played, release, options)
-            Dim run = pipeline.RunAsync(CancellationToken.None)
+            Dim run = Task.Run(Function() pipeline.RunAsync(CancellationToken.None))
             WaitUntil(Function() played.Count = 1)
             pipeline.Pause()
             Assert.True(pipeline.IsPaused)
@@ -133,29 +133,58 @@ End Class
 
 ''' <summary>Read aloud as the host starts it: ReadAloudService, the window, the playback service and the stand-in's speech.</summary>
 Public Class ReadAloudServiceTests
-    Private Shared _ui As SynchronizationContext
+    Private Shared _uiThread As Thread
 
-    ''' <summary>Runs the library's UI thread on a thread of its own that pumps messages, as the host's does.</summary>
+    ''' <summary>
+    ''' Runs the library's UI thread, as the host's, on a thread of its own that runs what is posted to it and
+    ''' pumps its windows' messages for the rest of the test run. (Mono's WindowsFormsSynchronizationContext
+    ''' posts to the first thread that made one, which may be another test's.)
+    ''' </summary>
     Private Shared Sub UseOwnUiThread()
-        If _ui Is Nothing Then
-            Dim ready As New ManualResetEventSlim()
-            Dim pump As New Thread(Sub()
-                                       UiThread.Initialize()
-                                       _ui = SynchronizationContext.Current
-                                       ready.Set()
-                                       Application.Run()
-                                   End Sub) With {.IsBackground = True}
-            pump.SetApartmentState(ApartmentState.STA)
-            pump.Start()
-            ready.Wait()
-        End If
-        _ui.Send(Sub(state) UiThread.Initialize(), Nothing)
+        If _uiThread IsNot Nothing Then Return
+        Dim posted As New Collections.Concurrent.BlockingCollection(Of Action)
+        Dim context As New PumpContext(posted)
+        Dim ready As New ManualResetEventSlim()
+        _uiThread = New Thread(Sub()
+                                   SynchronizationContext.SetSynchronizationContext(context)
+                                   UiThread.Initialize()
+                                   ready.Set()
+                                   Dim work As Action = Nothing
+                                   Do
+                                       If posted.TryTake(work, 20) Then work()
+                                       Application.DoEvents()
+                                       SynchronizationContext.SetSynchronizationContext(context)
+                                   Loop
+                               End Sub) With {.IsBackground = True}
+        _uiThread.SetApartmentState(ApartmentState.STA)
+        _uiThread.Start()
+        ready.Wait()
     End Sub
+
+    Private NotInheritable Class PumpContext
+        Inherits SynchronizationContext
+        Private ReadOnly _posted As Collections.Concurrent.BlockingCollection(Of Action)
+        Public Sub New(posted As Collections.Concurrent.BlockingCollection(Of Action))
+            _posted = posted
+        End Sub
+        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+            _posted.Add(Sub() d(state))
+        End Sub
+    End Class
+
+    ''' <summary>Awaits library work off the test thread, whose context may post back to it (see UseOwnUiThread).</summary>
+    Private Shared Function Await_(Of T)(work As Func(Of Task(Of T))) As T
+        Return Task.Run(work).Result
+    End Function
+
+    Private Shared Function Toggle(context As ISharedContext, text As String) As ReadAloudResult
+        Return Await_(Function() ReadAloudService.ToggleReadAloudAsync(context, text))
+    End Function
 
     Private Shared Sub SignIn()
         TestHost.EnsureBackend()
         If AppSession.Auth.IsAuthenticated Then Return
-        Dim answer = JObject.Parse(AppSession.Auth.LoginAsync("ada@example.test", "correct horse").Result)
+        Dim answer = JObject.Parse(Await_(Function() AppSession.Auth.LoginAsync("ada@example.test", "correct horse")))
         AppSession.Auth.SetDirectLoginToken(answer.Value(Of String)("access_token"), answer.Value(Of String)("refresh_token"))
     End Sub
 
@@ -186,7 +215,7 @@ Public Class ReadAloudServiceTests
 
     <Fact>
     Public Sub ToggleWithoutTextReportsNoText()
-        Dim result = ReadAloudService.ToggleReadAloudAsync(New HostContext(), " " & vbCrLf & vbTab).Result
+        Dim result = Toggle(New HostContext(), " " & vbCrLf & vbTab)
         Assert.Equal(ReadAloudStatus.NoText, result.Status)
         Assert.Equal(Loc.Get("ReadAloud_NoText"), result.Message)
         Assert.False(ReadAloudManager.IsActive)
@@ -196,15 +225,15 @@ Public Class ReadAloudServiceTests
     Public Sub ToggleWithoutATextToSpeechModelReportsNoModel()
         ' Signed out, the models are forgotten; the sign-in dialog is closed unanswered.
         TestHost.EnsureBackend()
-        AppSession.SignOutAsync().Wait()
+        Task.Run(Function() AppSession.SignOutAsync()).Wait()
         Dim closer = Task.Run(Sub()
                                   WaitUntil(Function() OpenForm(Loc.Get("Login_Title")) IsNot Nothing)
                                   Dim login = OpenForm(Loc.Get("Login_Title"))
                                   login.Invoke(New Action(AddressOf login.Close))
                               End Sub)
         Try
-            Dim result = ReadAloudService.ToggleReadAloudAsync(New HostContext(), "Read this.").Result
-            Assert.True(ReadAloudStatus.NoModel = result.Status, result.Message)
+            Dim result = Toggle(New HostContext(), "Read this.")
+            Assert.Equal(ReadAloudStatus.NoModel, result.Status)
             Assert.Equal(Loc.Get("ReadAloud_NoModel"), result.Message)
             Assert.False(ReadAloudManager.IsActive)
             closer.Wait()
@@ -218,7 +247,7 @@ Public Class ReadAloudServiceTests
         SignIn()
         UseOwnUiThread()
         Dim context As New HostContext()
-        Dim started = ReadAloudService.ToggleReadAloudAsync(context, "  First sentence. Second one!  ").Result
+        Dim started = Toggle(context, "  First sentence. Second one!  ")
         Assert.Equal(ReadAloudStatus.Started, started.Status)
         Assert.True(ReadAloudManager.IsActive)
         Assert.Equal("speech-1", context.INI_LiteLLMTextToSpeechModel)
@@ -235,7 +264,7 @@ Public Class ReadAloudServiceTests
         Assert.Equal(0, final.SentenceIndex)
         Assert.False(String.IsNullOrEmpty(final.ErrorMessage))
 
-        Dim stopped = ReadAloudService.ToggleReadAloudAsync(context, "").Result
+        Dim stopped = Toggle(context, "")
         Assert.Equal(ReadAloudStatus.Stopped, stopped.Status)
         Assert.False(ReadAloudManager.IsActive)
         WaitUntil(Function() OpenForm(Loc.Get("ReadAloud_WindowTitle")) Is Nothing)
@@ -244,7 +273,7 @@ Public Class ReadAloudServiceTests
     <Fact>
     Public Sub TheStandInSynthesizesASentenceAsMp3()
         SignIn()
-        Dim audio = LiteLLMTextToSpeechClient.GenerateSpeechAsync("Hello from the test.", "speech-1").Result
+        Dim audio = Await_(Function() LiteLLMTextToSpeechClient.GenerateSpeechAsync("Hello from the test.", "speech-1"))
         ' An MPEG audio frame starts with eleven set bits.
         Assert.True(audio.Length > 1000)
         Assert.Equal(&HFF, CInt(audio(0)))

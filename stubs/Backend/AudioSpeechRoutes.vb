@@ -14,6 +14,12 @@ Public Class AudioSpeechRoutes
         Dim body = ctx.BodyJson()
         Dim text = body.Value(Of String)("input")
         Dim format = If(body.Value(Of String)("response_format"), "mp3")
+        Dim model = body.Value(Of String)("model")
+        If Not Store.Collection("curated_models").OfType(Of JObject)().Any(
+                Function(m) m.Value(Of String)("type") = "tts" AndAlso m.Value(Of String)("id") = "litellm:" & model) Then
+            ctx.Json(400, New JObject From {{"detail", New JObject From {{"error", "Unknown text-to-speech model: " & model}}}})
+            Return
+        End If
         If String.IsNullOrWhiteSpace(text) Then
             ctx.Json(400, New JObject From {{"detail", New JObject From {{"error", "input is required"}}}})
             Return
