@@ -7,6 +7,9 @@
 ''' </summary>
 Public NotInheritable Class ReadAloudManager
     Private Shared ReadOnly Gate As New Object()
+    ''' <summary>True from Start until Stop or the window closes; the window itself exists once it is opened on the UI thread.</summary>
+    Private Shared _active As Boolean
+    Private Shared _startCount As Integer
     Private Shared _window As ReadAloudWindow
 
     Private Sub New()
@@ -15,7 +18,7 @@ Public NotInheritable Class ReadAloudManager
     Public Shared ReadOnly Property IsActive As Boolean
         Get
             SyncLock Gate
-                Return _window IsNot Nothing
+                Return _active
             End SyncLock
         End Get
     End Property
@@ -24,14 +27,23 @@ Public NotInheritable Class ReadAloudManager
                                  marker As IReadAloudMarker, voice As String) As ReadAloudStartOutcome
         If String.IsNullOrWhiteSpace(text) Then Return ReadAloudStartOutcome.NoText
         If String.IsNullOrWhiteSpace(model) Then Return ReadAloudStartOutcome.NoModel
-        Dim window As ReadAloudWindow
+        Dim thisStart As Integer
         SyncLock Gate
-            If _window IsNot Nothing Then Return ReadAloudStartOutcome.AlreadyRunning
-            ' Only the controls are built here; the window gets its handle when Open shows it on the UI thread.
-            window = New ReadAloudWindow(context, text, model, marker, voice)
-            _window = window
+            If _active Then Return ReadAloudStartOutcome.AlreadyRunning
+            _active = True
+            _startCount += 1
+            thisStart = _startCount
         End SyncLock
-        OnUiThread(AddressOf window.Open)
+        ' The window is built on the UI thread, unless a Stop (or a newer Start) came first.
+        OnUiThread(Sub()
+                       Dim window As ReadAloudWindow
+                       SyncLock Gate
+                           If Not _active OrElse thisStart <> _startCount Then Return
+                           window = New ReadAloudWindow(context, text, model, marker, voice)
+                           _window = window
+                       End SyncLock
+                       window.Open()
+                   End Sub)
         Return ReadAloudStartOutcome.Started
     End Function
 
@@ -40,11 +52,10 @@ Public NotInheritable Class ReadAloudManager
         SyncLock Gate
             window = _window
             _window = Nothing
+            _active = False
         End SyncLock
-        If window Is Nothing Then Return
-        window.Stopped = True
         TextToSpeechPlaybackService.Stop()
-        OnUiThread(AddressOf window.Close)
+        If window IsNot Nothing Then OnUiThread(AddressOf window.Close)
     End Sub
 
     Private Shared Sub OnUiThread(action As Action)
@@ -71,7 +82,6 @@ Public NotInheritable Class ReadAloudManager
         Private ReadOnly _clock As New Windows.Forms.Timer With {.Interval = 500}
         ''' <summary>Counts the runs started by this window; only the latest one shows how it ended.</summary>
         Private _run As Integer
-        Public Stopped As Boolean
 
         Public Sub New(context As ISharedContext, text As String, model As String, marker As IReadAloudMarker, voice As String)
             _context = context
@@ -116,12 +126,8 @@ Public NotInheritable Class ReadAloudManager
             AddHandler _clock.Tick, Sub(s, e) _elapsed.Text = FormatElapsed(TextToSpeechPlaybackService.Elapsed)
         End Sub
 
-        ''' <summary>Shows the window and starts reading, unless the window was stopped before it opened.</summary>
+        ''' <summary>Shows the window and starts reading.</summary>
         Public Sub Open()
-            If Stopped Then
-                Dispose()
-                Return
-            End If
             AddHandler TextToSpeechPlaybackService.ProgressChanged, AddressOf OnProgressChanged
             Show()
             _clock.Start()
@@ -199,7 +205,10 @@ Public NotInheritable Class ReadAloudManager
             _clock.Dispose()
             _marker?.Clear()
             SyncLock Gate
-                If _window Is Me Then _window = Nothing
+                If _window Is Me Then
+                    _window = Nothing
+                    _active = False
+                End If
             End SyncLock
             TextToSpeechPlaybackService.Stop()
             MyBase.OnFormClosed(e)
