@@ -1,0 +1,282 @@
+Public Class ReadAloudTests
+    <Theory>
+    <InlineData("Hello there. How are you? Fine!", "0:Hello there.|13:How are you?|26:Fine!")>
+    <InlineData("  Pi is 3.14 today." & vbCrLf & vbCrLf & "Next line", "2:Pi is 3.14 today.|23:Next line")>
+    <InlineData("He said ""Stop!"" Then (he left.) End", "0:He said ""Stop!""|16:Then (he left.)|32:End")>
+    <InlineData(" ...  ", "1:...")>
+    <InlineData("", "")>
+    <InlineData(Nothing, "")>
+    Public Sub SplitsSentencesWithTheirOffsetsInTheText(text As String, expected As String)
+        Dim segments = SentenceSplitter.Split(text)
+        Assert.Equal(expected, String.Join("|", segments.Select(Function(s) s.Start & ":" & s.Text)))
+        For Each segment In segments
+            Assert.Equal(segment.Text, text.Substring(segment.Start, segment.Length))
+            Assert.Equal(segments.ToList().IndexOf(segment), segment.Index)
+        Next
+    End Sub
+
+    Private Shared Function Sentences(count As Integer) As IReadOnlyList(Of SentenceSegment)
+        Return SentenceSplitter.Split(String.Join(" ", Enumerable.Range(0, count).Select(Function(i) $"Sentence {i}.")))
+    End Function
+
+    <Fact>
+    Public Sub PipelinePlaysInOrderWithinItsBoundsWhenSynthesesFinishOutOfOrder()
+        Dim segments = Sentences(7)
+        Dim running = 0, mostRunning = 0, played As New List(Of Integer), tooFarAhead As New List(Of Integer)
+        Dim options As New SentencePlaybackOptions With {.MaxConcurrentSyntheses = 2, .Lookahead = 3}
+        Dim synthesize = Async Function(segment As SentenceSegment, token As CancellationToken) As Task(Of Byte())
+                             Dim now = Interlocked.Increment(running)
+                             SyncLock played
+                                 mostRunning = Math.Max(mostRunning, now)
+                                 If segment.Index > played.Count + options.Lookahead Then tooFarAhead.Add(segment.Index)
+                             End SyncLock
+                             ' Later sentences finish sooner.
+                             Await Task.Delay((segments.Count - segment.Index) * 15, token)
+                             Interlocked.Decrement(running)
+                             Return New Byte() {CByte(segment.Index)}
+                         End Function
+        Dim play = Function(segment As SentenceSegment, audio As Byte(), token As CancellationToken) As Task
+                       Assert.Equal(segment.Index, CInt(audio(0)))
+                       SyncLock played
+                           played.Add(segment.Index)
+                       End SyncLock
+                       Return Task.Delay(5, token)
+                   End Function
+        Dim reports As New List(Of ReadAloudProgress)
+        Using pipeline As New SentencePlaybackPipeline(segments, synthesize, play, AddressOf reports.Add, options)
+            Dim final = Task.Run(Function() pipeline.RunAsync(CancellationToken.None)).Result
+            Assert.Equal(ReadAloudState.Finished, final.State)
+            Assert.Equal(ReadAloudState.Finished, pipeline.State)
+            Assert.True(pipeline.Elapsed > TimeSpan.Zero)
+        End Using
+        Assert.Equal(Enumerable.Range(0, 7), played)
+        Assert.Equal(2, mostRunning)
+        Assert.Empty(tooFarAhead)
+        Assert.Equal(Enumerable.Range(0, 7), reports.Where(Function(r) r.State = ReadAloudState.Playing).Select(Function(r) r.SentenceIndex))
+        Assert.Equal(segments(3).Start, reports.First(Function(r) r.SentenceIndex = 3).SentenceStart)
+    End Sub
+
+    ''' <summary>A pipeline over three sentences whose synthesis is instant and whose playback lasts until
+    ''' the sentence is released (or cancelled); played records each sentence as it starts.</summary>
+    Private Shared Function HeldPipeline(played As List(Of Integer), release As SemaphoreSlim, options As SentencePlaybackOptions,
+                                         Optional failAt As Integer = -1) As SentencePlaybackPipeline
+        Return New SentencePlaybackPipeline(
+            Sentences(3),
+            Function(segment, token)
+                If segment.Index = failAt Then Return Task.FromException(Of Byte())(New InvalidOperationException("speech failed"))
+                Return Task.FromResult(New Byte() {1})
+            End Function,
+            Async Function(segment, audio, token)
+                SyncLock played
+                    played.Add(segment.Index)
+                End SyncLock
+                Await release.WaitAsync(token)
+            End Function,
+            Nothing, options)
+    End Function
+
+    Private Shared Sub WaitUntil(condition As Func(Of Boolean))
+        For attempt = 1 To 200
+            If condition() Then Return
+            Thread.Sleep(25)
+        Next
+        Throw New TimeoutException()
+    End Sub
+
+    <Fact>
+    Public Sub PipelineStopsTheSentenceBeingPlayed()
+        Dim played As New List(Of Integer)
+        Using release As New SemaphoreSlim(0), pipeline = HeldPipeline(played, release, New SentencePlaybackOptions())
+            Dim run = Task.Run(Function() pipeline.RunAsync(CancellationToken.None))
+            WaitUntil(Function() played.Count = 1)
+            pipeline.Stop()
+            Assert.True(run.Wait(5000))
+            Assert.Equal(ReadAloudState.Stopped, run.Result.State)
+            Assert.Equal(0, run.Result.SentenceIndex)
+        End Using
+        Assert.Equal({0}, played)
+    End Sub
+
+    <Fact>
+    Public Sub PipelineReportsTheFailedSynthesisAfterPlayingTheSentencesBeforeIt()
+        Dim played As New List(Of Integer)
+        Using release As New SemaphoreSlim(10), pipeline = HeldPipeline(played, release, New SentencePlaybackOptions(), failAt:=1)
+            Dim final = Task.Run(Function() pipeline.RunAsync(CancellationToken.None)).Result
+            Assert.Equal(ReadAloudState.Failed, final.State)
+            Assert.Equal("speech failed", final.ErrorMessage)
+            Assert.Equal(1, final.SentenceIndex)
+        End Using
+        Assert.Equal({0}, played)
+    End Sub
+
+    <Fact>
+    Public Sub PipelinePausesThroughTheDelegatesAndHoldsTheNextSentenceUntilResumed()
+        Dim played As New List(Of Integer), calls As New List(Of String)
+        Dim options As New SentencePlaybackOptions With {.PausePlayback = Sub() calls.Add("pause"), .ResumePlayback = Sub() calls.Add("resume")}
+        Using release As New SemaphoreSlim(0), pipeline = HeldPipeline(played, release, options)
+            Dim run = Task.Run(Function() pipeline.RunAsync(CancellationToken.None))
+            WaitUntil(Function() played.Count = 1)
+            pipeline.Pause()
+            Assert.True(pipeline.IsPaused)
+            Assert.Equal(ReadAloudState.Paused, pipeline.State)
+            release.Release()
+            Thread.Sleep(200)
+            Assert.Equal({0}, played)
+            pipeline.Resume()
+            release.Release(2)
+            Assert.Equal(ReadAloudState.Finished, run.Result.State)
+        End Using
+        Assert.Equal({0, 1, 2}, played)
+        Assert.Equal({"pause", "resume"}, calls)
+    End Sub
+End Class
+
+''' <summary>Read aloud as the host starts it: ReadAloudService, the window, the playback service and the stand-in's speech.</summary>
+Public Class ReadAloudServiceTests
+    Private Shared _uiThread As Thread
+
+    ''' <summary>
+    ''' Runs the library's UI thread, as the host's, on a thread of its own that runs what is posted to it and
+    ''' pumps its windows' messages for the rest of the test run. (Mono's WindowsFormsSynchronizationContext
+    ''' posts to the first thread that made one, which may be another test's.)
+    ''' </summary>
+    Private Shared Sub UseOwnUiThread()
+        If _uiThread IsNot Nothing Then Return
+        Dim posted As New Collections.Concurrent.BlockingCollection(Of Action)
+        Dim context As New PumpContext(posted)
+        Dim ready As New ManualResetEventSlim()
+        _uiThread = New Thread(Sub()
+                                   SynchronizationContext.SetSynchronizationContext(context)
+                                   UiThread.Initialize()
+                                   ready.Set()
+                                   Dim work As Action = Nothing
+                                   Do
+                                       If posted.TryTake(work, 20) Then work()
+                                       Application.DoEvents()
+                                       SynchronizationContext.SetSynchronizationContext(context)
+                                   Loop
+                               End Sub) With {.IsBackground = True}
+        _uiThread.SetApartmentState(ApartmentState.STA)
+        _uiThread.Start()
+        ready.Wait()
+    End Sub
+
+    Private NotInheritable Class PumpContext
+        Inherits SynchronizationContext
+        Private ReadOnly _posted As Collections.Concurrent.BlockingCollection(Of Action)
+        Public Sub New(posted As Collections.Concurrent.BlockingCollection(Of Action))
+            _posted = posted
+        End Sub
+        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+            _posted.Add(Sub() d(state))
+        End Sub
+    End Class
+
+    ''' <summary>Awaits library work off the test thread, whose context may post back to it (see UseOwnUiThread).</summary>
+    Private Shared Function Await_(Of T)(work As Func(Of Task(Of T))) As T
+        Return Task.Run(work).Result
+    End Function
+
+    Private Shared Function Toggle(context As ISharedContext, text As String) As ReadAloudResult
+        Return Await_(Function() ReadAloudService.ToggleReadAloudAsync(context, text))
+    End Function
+
+    Private Shared Sub SignIn()
+        TestHost.EnsureBackend()
+        If AppSession.Auth.IsAuthenticated Then Return
+        Dim answer = JObject.Parse(Await_(Function() AppSession.Auth.LoginAsync("ada@example.test", "correct horse")))
+        AppSession.Auth.SetDirectLoginToken(answer.Value(Of String)("access_token"), answer.Value(Of String)("refresh_token"))
+    End Sub
+
+    Private Shared Function OpenForm(title As String) As Form
+        Return Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.Text = title)
+    End Function
+
+    Private Shared Function LabelTexts(form As Form) As List(Of String)
+        Return DirectCast(form.Invoke(Function() Descendants(form).OfType(Of Label)().Select(Function(l) l.Text).ToList()), List(Of String))
+    End Function
+
+    Private Shared Iterator Function Descendants(parent As Control) As IEnumerable(Of Control)
+        For Each child As Control In parent.Controls
+            Yield child
+            For Each grandChild In Descendants(child)
+                Yield grandChild
+            Next
+        Next
+    End Function
+
+    Private Shared Sub WaitUntil(condition As Func(Of Boolean))
+        For attempt = 1 To 400
+            If condition() Then Return
+            Thread.Sleep(50)
+        Next
+        Throw New TimeoutException()
+    End Sub
+
+    <Fact>
+    Public Sub ToggleWithoutTextReportsNoText()
+        Dim result = Toggle(New HostContext(), " " & vbCrLf & vbTab)
+        Assert.Equal(ReadAloudStatus.NoText, result.Status)
+        Assert.Equal(Loc.Get("ReadAloud_NoText"), result.Message)
+        Assert.False(ReadAloudManager.IsActive)
+    End Sub
+
+    <Fact>
+    Public Sub ToggleWithoutATextToSpeechModelReportsNoModel()
+        ' Signed out, the models are forgotten; the sign-in dialog is closed unanswered.
+        TestHost.EnsureBackend()
+        Task.Run(Function() AppSession.SignOutAsync()).Wait()
+        Dim closer = Task.Run(Sub()
+                                  WaitUntil(Function() OpenForm(Loc.Get("Login_Title")) IsNot Nothing)
+                                  Dim login = OpenForm(Loc.Get("Login_Title"))
+                                  login.Invoke(New Action(AddressOf login.Close))
+                              End Sub)
+        Try
+            Dim result = Toggle(New HostContext(), "Read this.")
+            Assert.Equal(ReadAloudStatus.NoModel, result.Status)
+            Assert.Equal(Loc.Get("ReadAloud_NoModel"), result.Message)
+            Assert.False(ReadAloudManager.IsActive)
+            closer.Wait()
+        Finally
+            AppSession.ResetAuthPromptCancellation()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ToggleOpensTheWindowWhichShowsTheFailedPlaybackAndASecondToggleStops()
+        SignIn()
+        UseOwnUiThread()
+        Dim context As New HostContext()
+        Dim started = Toggle(context, "  First sentence. Second one!  ")
+        Assert.Equal(ReadAloudStatus.Started, started.Status)
+        Assert.True(ReadAloudManager.IsActive)
+        Assert.Equal("speech-1", context.INI_LiteLLMTextToSpeechModel)
+
+        ' The first sentence is synthesized by the stand-in; its playback fails, as no audio device exists here.
+        Dim failedPrefix = String.Format(Loc.Get("ReadAloud_ErrorPrefix"), "")
+        WaitUntil(Function()
+                      Dim window = OpenForm(Loc.Get("ReadAloud_WindowTitle"))
+                      Return window IsNot Nothing AndAlso LabelTexts(window).Any(Function(t) t.StartsWith(failedPrefix) AndAlso t.Length > failedPrefix.Length)
+                  End Function)
+        Assert.Contains(Loc.Get("ReadAloud_StatusFailed"), LabelTexts(OpenForm(Loc.Get("ReadAloud_WindowTitle"))))
+        Dim final = TextToSpeechPlaybackService.LastProgress
+        Assert.Equal(ReadAloudState.Failed, final.State)
+        Assert.Equal(0, final.SentenceIndex)
+        Assert.False(String.IsNullOrEmpty(final.ErrorMessage))
+
+        Dim stopped = Toggle(context, "")
+        Assert.Equal(ReadAloudStatus.Stopped, stopped.Status)
+        Assert.False(ReadAloudManager.IsActive)
+        WaitUntil(Function() OpenForm(Loc.Get("ReadAloud_WindowTitle")) Is Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub TheStandInSynthesizesASentenceAsMp3()
+        SignIn()
+        Dim audio = Await_(Function() LiteLLMTextToSpeechClient.GenerateSpeechAsync("Hello from the test.", "speech-1"))
+        ' An MPEG audio frame starts with eleven set bits.
+        Assert.True(audio.Length > 1000)
+        Assert.Equal(&HFF, CInt(audio(0)))
+        Assert.Equal(&HE0, audio(1) And &HE0)
+    End Sub
+End Class
