@@ -36,29 +36,50 @@ Public Module SessionSupport
         AppSession.Auth.SetDirectLoginToken(Nothing, Nothing)
     End Function
 
-    ''' <summary>Runs the call on an STA thread that pumps messages until it ends (at most 60 s).</summary>
+    Private _ui As Control
+
+    ''' <summary>
+    ''' The one UI thread of the tests, started once: Mono's WindowsFormsSynchronizationContext posts
+    ''' every continuation to the thread that first made one, so all UI work has to run there.
+    ''' </summary>
+    Private Function UiInvoker() As Control
+        SyncLock GetType(SessionSupport)
+            If _ui Is Nothing Then
+                Dim ready As New ManualResetEventSlim()
+                Dim thread As New Thread(Sub()
+                                             SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+                                             _ui = New Control()
+                                             _ui.CreateControl()
+                                             ready.Set()
+                                             Application.Run()
+                                         End Sub) With {.IsBackground = True}
+                thread.SetApartmentState(ApartmentState.STA)
+                thread.Start()
+                ready.Wait()
+            End If
+            Return _ui
+        End SyncLock
+    End Function
+
+    ''' <summary>Runs the call on the UI thread and waits for its end (at most 90 s; a dialog left open
+    ''' is then closed).</summary>
     Public Function OnUiThread(Of T)(work As Func(Of Task(Of T))) As T
-        Dim result As T
-        Dim failure As Exception = Nothing
-        Dim thread As New Thread(Sub()
-                                     Try
-                                         Dim task = work()
-                                         Dim deadline = DateTime.UtcNow.AddSeconds(60)
-                                         While Not task.IsCompleted AndAlso DateTime.UtcNow < deadline
-                                             Application.DoEvents()
-                                             Thread.Sleep(5)
-                                         End While
-                                         If Not task.IsCompleted Then Throw New TimeoutException("The call did not end.")
-                                         result = task.GetAwaiter().GetResult()
-                                     Catch ex As Exception
-                                         failure = ex
-                                     End Try
-                                 End Sub) With {.IsBackground = True}
-        thread.SetApartmentState(ApartmentState.STA)
-        thread.Start()
-        thread.Join()
-        If failure IsNot Nothing Then Throw New Exception("Failed on the UI thread", failure)
-        Return result
+        Dim started As New TaskCompletionSource(Of Task(Of T))()
+        UiInvoker().BeginInvoke(New Action(Sub()
+                                               Try
+                                                   started.SetResult(work())
+                                               Catch ex As Exception
+                                                   started.SetException(ex)
+                                               End Try
+                                           End Sub))
+        Dim running = started.Task.Unwrap()
+        If Not running.Wait(TimeSpan.FromSeconds(90)) Then
+            For Each open In Application.OpenForms.Cast(Of Form)().ToList()
+                open.BeginInvoke(New Action(AddressOf open.Close))
+            Next
+            Throw New TimeoutException("The call did not end; a dialog stayed open.")
+        End If
+        Return running.GetAwaiter().GetResult()
     End Function
 
     ''' <summary>Waits (at most 20 s) for an open form of that type, then runs the action with it on a
@@ -67,9 +88,14 @@ Public Module SessionSupport
         Return Task.Run(Sub()
                             Dim deadline = DateTime.UtcNow.AddSeconds(20)
                             Do
-                                Dim form = Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(f) f.Visible)
+                                Dim form = Application.OpenForms.OfType(Of TForm)().FirstOrDefault(Function(f) f.Visible AndAlso f.IsHandleCreated)
                                 If form IsNot Nothing Then
-                                    action(form)
+                                    Try
+                                        action(form)
+                                    Catch
+                                        form.BeginInvoke(New Action(AddressOf form.Close))
+                                        Throw
+                                    End Try
                                     Return
                                 End If
                                 Thread.Sleep(50)

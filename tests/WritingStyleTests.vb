@@ -97,4 +97,32 @@ Public Class WritingStyleTests
         Assert.Empty(WritingStyleStore.Styles)
     End Function
 
+    <Fact>
+    Public Async Function TheWindowCreatesAStyleAndMakesItTheDefault() As Task
+        Await SignInWithoutStylesAsync()
+
+        Dim labels = OnUiThread(
+            Async Function()
+                Using form As New WritingStyleManagerForm(False)
+                    form.Show()
+                    Dim button = Function(key As String) form.Controls.OfType(Of Button)().Single(Function(b) b.Text = Loc.Get(key))
+                    Dim list = form.Controls.OfType(Of ListBox)().Single()
+                    button("WritingStyle_Btn_New").PerformClick()
+                    form.Controls.OfType(Of TextBox)().First(Function(t) Not t.Multiline).Text = "Letters"
+                    form.Controls.OfType(Of TextBox)().Single(Function(t) t.Multiline).Text = "Sign with kind regards."
+                    button("WritingStyle_Btn_Save").PerformClick()
+                    While WritingStyleStore.OwnedStyleCount() = 0 OrElse Not button("WritingStyle_Btn_SetDefault").Enabled
+                        Await Task.Delay(20)
+                    End While
+                    button("WritingStyle_Btn_SetDefault").PerformClick()
+                    While WritingStyleStore.DefaultStyleId Is Nothing OrElse Not button("WritingStyle_Btn_Delete").Enabled
+                        Await Task.Delay(20)
+                    End While
+                    Return list.Items.Cast(Of String)().ToList()
+                End Using
+            End Function)
+
+        Assert.Contains("Letters" & Loc.Get("WritingStyle_DefaultSuffix"), labels)
+    End Function
+
 End Class
