@@ -119,6 +119,7 @@ Public Class AuthManager
                                                         Optional budget As TimeSpan? = Nothing) As Task(Of HttpResponseMessage)
         ' The body is buffered first so that the retry can send it again.
         Dim body As Byte() = Nothing
+        Dim contentHeaders = request.Content?.Headers.ToList()
         If request.Content IsNot Nothing Then body = Await request.Content.ReadAsByteArrayAsync()
         Dim usedToken = _accessToken
         Dim response = Await SendOnceAsync(request, usedToken, completion, cancellationToken, budget)
@@ -131,7 +132,7 @@ Public Class AuthManager
             Next
             If body IsNot Nothing Then
                 retry.Content = New ByteArrayContent(body)
-                For Each header In request.Content.Headers
+                For Each header In contentHeaders
                     retry.Content.Headers.TryAddWithoutValidation(header.Key, header.Value)
                 Next
             End If

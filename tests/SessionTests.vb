@@ -72,9 +72,10 @@ Public Class SessionTests
         ' A token the server refuses; the refresh token stays stored.
         AppSession.Auth.SetDirectLoginToken("e30.e30.forged", Nothing)
 
-        Dim folders = Await New PromptsClient().GetPromptFoldersAsync()
+        ' A POST, so that the body is sent again too.
+        Dim result = Await New LiteLLMProxyChatClient().CompleteAsync("", "sent twice")
 
-        Assert.Equal(2, folders.Count)
+        Assert.Equal("sent twice", result.Text)
         Assert.Equal(Email, AppSession.Auth.AccessTokenClaims.Value(Of String)("email"))
     End Function
 
