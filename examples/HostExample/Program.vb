@@ -23,6 +23,7 @@ Public Class HostForm
 
     Private ReadOnly _context As ISharedContext = New HostContext()
     Private ReadOnly _ribbon As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 40}
+    Private ReadOnly _status As New Label With {.Dock = DockStyle.Bottom, .Height = 24}
     ''' <summary>Stands for the document.</summary>
     Private ReadOnly _document As New TextBox With {.Multiline = True, .Dock = DockStyle.Fill, .ScrollBars = ScrollBars.Vertical}
 
@@ -31,13 +32,38 @@ Public Class HostForm
         ClientSize = New Size(1000, 650)
         Controls.Add(_document)
         Controls.Add(_ribbon)
+        Controls.Add(_status)
         AddHandler Load, Sub(s, e) OnHostLoad()
     End Sub
 
     Private Sub OnHostLoad()
         UiThread.Initialize()
         LocalPreferences.Apply(_context)
+        AppSession.OfficePluginService = OfficeSettingsCatalog.ServiceFromRDV(_context.RDV)
         SharedMethods.TaskPanes = New Microsoft.Office.Tools.CustomTaskPaneCollection(Me)
+        TranscriptionPaneManager.ActiveWindowResolver = Function() Me
+        TranscriptionPaneHostOptions.InsertCallback = Sub(text) _document.SelectedText = text
+
+        AddButton("Sign in", Async Sub() ShowStatus(If(Await AppSession.EnsureAuthenticatedAsync(True), "Signed in", "Not signed in")))
+        AddButton("Sign out", Async Sub()
+                                  Await AppSession.SignOutAsync()
+                                  ShowStatus("Signed out")
+                              End Sub)
+        AddButton("Chat", Sub() CopilotPaneManager.Toggle(_context))
+        AddButton("Ask chat", Sub() CopilotPaneManager.Show(_context)?.SendUserMessageWithModel(Nothing, If(_document.SelectionLength > 0, _document.SelectedText, _document.Text)))
+        AddButton("Transcription", Sub() TranscriptionPaneManager.Toggle(_context))
+        AddButton("Dictation", Sub() DictationManager.Start(_context, Sub(text) _document.SelectedText = text))
+        AddButton("Read aloud", Async Sub() ShowStatus((Await ReadAloudService.ToggleReadAloudAsync(_context, _document.SelectedText)).Message))
+        AddButton("Writing styles", Sub()
+                                        Using styles As New WritingStyleManagerForm(Not AppSession.Auth.IsAuthenticated)
+                                            styles.ShowDialog(Me)
+                                        End Using
+                                    End Sub)
+        AddButton("Web-pane test", Sub() WebPaneBootstrapTest.Show())
+    End Sub
+
+    Private Sub ShowStatus(message As String)
+        _status.Text = message
     End Sub
 
     Private Sub AddButton(caption As String, onClick As Action)
