@@ -22,7 +22,7 @@ Public Class HostForm
     Inherits Form
 
     Private ReadOnly _context As ISharedContext = New HostContext()
-    Private ReadOnly _ribbon As New FlowLayoutPanel With {.Dock = DockStyle.Top, .Height = 40}
+    Private ReadOnly _ribbon As New FlowLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True}
     Private ReadOnly _status As New Label With {.Dock = DockStyle.Bottom, .Height = 24}
     ''' <summary>Stands for the document.</summary>
     Private ReadOnly _document As New TextBox With {.Multiline = True, .Dock = DockStyle.Fill, .ScrollBars = ScrollBars.Vertical}
@@ -54,8 +54,9 @@ Public Class HostForm
         AddButton("Transcription", Sub() TranscriptionPaneManager.Toggle(_context))
         AddButton("Dictation", Sub() DictationManager.Start(_context, Sub(text) _document.SelectedText = text))
         AddButton("Read aloud", Async Sub() ShowStatus((Await ReadAloudService.ToggleReadAloudAsync(_context, _document.SelectedText)).Message))
-        AddButton("Writing styles", Sub()
-                                        Using styles As New WritingStyleManagerForm(Not AppSession.Auth.IsAuthenticated)
+        AddButton("Writing styles", Async Sub()
+                                        Dim live = AppSession.Auth.IsAuthenticated AndAlso Await WritingStyleStore.EnsureLoadedAsync()
+                                        Using styles As New WritingStyleManagerForm(Not live)
                                             styles.ShowDialog(Me)
                                         End Using
                                     End Sub)
