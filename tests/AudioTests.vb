@@ -95,24 +95,6 @@ Public Class AudioRecordingRepositoryTests
 End Class
 
 Public Class DictationTests
-    ''' <summary>Waits for a modal dialog, answers it with its first button and returns its title and message.</summary>
-    Friend Shared Function CloseDialogWhenShown() As Task(Of String)
-        Return Task.Run(Function()
-                            For attempt = 1 To 200
-                                Dim dialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal)
-                                If dialog IsNot Nothing Then
-                                    Return CStr(dialog.Invoke(Function()
-                                                                  Dim message = dialog.Text & ": " & dialog.Controls.OfType(Of Label)().First().Text
-                                                                  DirectCast(dialog.AcceptButton, Button).PerformClick()
-                                                                  Return message
-                                                              End Function))
-                                End If
-                                Thread.Sleep(50)
-                            Next
-                            Return Nothing
-                        End Function)
-    End Function
-
     <Theory>
     <InlineData(False, "Transcription_ErrSelectModel")>
     <InlineData(True, "Transcription_ErrNoMic")>
@@ -121,8 +103,8 @@ Public Class DictationTests
         AppSession.LiteLLMTranscriptionModels = If(hasModel, New List(Of String) From {"transcribe-1"}, New List(Of String))
         Try
             Dim inserted As New List(Of String)
-            Dim message = CloseDialogWhenShown()
-            DictationManager.Start(New TestHost.HostContext(), AddressOf inserted.Add)
+            Dim message = AnswerMessageBox()
+            OnUi(Sub() DictationManager.Start(New TestHost.HostContext(), AddressOf inserted.Add))
             Assert.Equal(Loc.Get("Dictation_DialogTitle") & ": " & Loc.Get(messageKey), message.Result)
             Assert.Empty(Application.OpenForms.OfType(Of DictationOverlay)())
         Finally
@@ -132,12 +114,6 @@ Public Class DictationTests
 End Class
 
 Public Class AudioTranscriptionTests
-    Friend Shared Async Function SignInAsync() As Task
-        TestHost.EnsureBackend()
-        Dim body = JObject.Parse(Await AppSession.Auth.LoginAsync("ada@example.test", "correct horse"))
-        AppSession.Auth.SetDirectLoginToken(body.Value(Of String)("access_token"), body.Value(Of String)("refresh_token"))
-    End Function
-
     ''' <summary>Speech made by espeak-ng (a 22.05 kHz WAV, which the stand-in converts).</summary>
     Friend Shared Function SpeechWav(text As String) As Byte()
         Dim wavPath = Path.GetTempFileName()
@@ -153,7 +129,7 @@ Public Class AudioTranscriptionTests
 
     <Fact>
     Public Async Function ARecordingIsTranscribedAndKeepsItsTextAndSegments() As Task
-        Await SignInAsync()
+        Assert.True(Await SignInAsync())
         Dim rec = AudioRecordingRepositoryTests.SaveRecording(0, SpeechWav("hello world. open the window please."))
         Dim result = Await AudioTranscriptionService.TranscribeWithSegmentsAsync(rec, New TestHost.HostContext With {.INI_LiteLLMTranscriptionModel = "transcribe-1"})
         Assert.False(String.IsNullOrWhiteSpace(result.Text))
@@ -182,130 +158,93 @@ Public Class AudioTranscriptionTests
 End Class
 
 Public Class TranscriptionPaneTests
-    Private Shared Function Controls(Of T As Control)(root As Control) As List(Of T)
-        Dim found = root.Controls.OfType(Of T)().ToList()
-        For Each child As Control In root.Controls
-            found.AddRange(Controls(Of T)(child))
-        Next
-        Return found
-    End Function
-
     Private Shared Function ButtonOf(pane As Control, key As String) As Button
-        Return Controls(Of Button)(pane).First(Function(b) b.Text = Loc.Get(key))
+        Return Descendants(Of Button)(pane).First(Function(b) b.Text = Loc.Get(key))
     End Function
 
-    ''' <summary>
-    ''' The test thread as UI thread: work posted to it waits for PumpUntil. (Mono's
-    ''' WindowsFormsSynchronizationContext posts to the first thread that made one, which may be another test's.)
-    ''' </summary>
-    Private NotInheritable Class TestUiContext
-        Inherits SynchronizationContext
-        Public ReadOnly Posted As New Concurrent.ConcurrentQueue(Of Action)
-        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
-            Posted.Enqueue(Sub() d(state))
-        End Sub
-    End Class
-
-    Private Shared Sub PumpUntil(condition As Func(Of Boolean))
-        Dim watch = Stopwatch.StartNew()
-        Dim work As Action = Nothing
-        While Not condition() AndAlso watch.Elapsed < TimeSpan.FromSeconds(15)
-            While DirectCast(SynchronizationContext.Current, TestUiContext).Posted.TryDequeue(work)
-                work()
-            End While
-            Application.DoEvents()
-            Thread.Sleep(20)
-        End While
-        Assert.True(condition(), "timed out")
-    End Sub
-
-    ''' <summary>Runs the test with a pane of its own in a shown window, the test thread as UI thread.</summary>
-    Private Shared Sub WithPane(test As Action(Of TranscriptionPaneControl))
-        Dim previous = SynchronizationContext.Current
-        Try
-            Using host As New Form With {.ClientSize = New Drawing.Size(420, 650)}, pane As New TranscriptionPaneControl(New TestHost.HostContext()) With {.Dock = DockStyle.Fill}
-                host.Controls.Add(pane)
-                host.Show()
-                ' Set after the controls, whose creation installs Mono's own context.
-                SynchronizationContext.SetSynchronizationContext(New TestUiContext())
-                test(pane)
-            End Using
-        Finally
-            SynchronizationContext.SetSynchronizationContext(previous)
-        End Try
+    ''' <summary>Runs the test on the UI thread with a pane of its own in a shown window.</summary>
+    Private Shared Sub WithPane(test As Func(Of TranscriptionPaneControl, Task))
+        OnUi(Async Function()
+                 Using host As New Form With {.ClientSize = New Drawing.Size(420, 650)}, pane As New TranscriptionPaneControl(New TestHost.HostContext()) With {.Dock = DockStyle.Fill}
+                     host.Controls.Add(pane)
+                     host.Show()
+                     Await test(pane)
+                 End Using
+             End Function)
     End Sub
 
     <Fact>
-    Public Sub TheSelectedRecordingIsTranscribedShownWithItsTimesAndInserted()
-        AudioTranscriptionTests.SignInAsync().Wait()
+    Public Async Function TheSelectedRecordingIsTranscribedShownWithItsTimesAndInserted() As Task
+        Assert.True(Await SignInAsync())
         Dim rec = AudioRecordingRepositoryTests.SaveRecording(0, AudioTranscriptionTests.SpeechWav("hello world"))
         Dim inserted As String = Nothing
         TranscriptionPaneHostOptions.InsertCallback = Sub(text) inserted = text
         Try
-            WithPane(Sub(pane)
-                         Dim models = pane.RefreshModelsAsync()
-                         PumpUntil(Function() models.IsCompleted)
-                         Assert.Contains("transcribe-1", Controls(Of ComboBox)(pane)(0).Items.Cast(Of String)())
+            WithPane(Async Function(pane)
+                         Await pane.RefreshModelsAsync()
+                         Assert.Contains("transcribe-1", Descendants(Of ComboBox)(pane)(0).Items.Cast(Of String)())
                          ButtonOf(pane, "Mode_Transcribe").PerformClick()
-                         Dim segments = Controls(Of ListBox)(pane)(1)
-                         PumpUntil(Function() segments.Items.Count > 0)
+                         Dim segments = Descendants(Of ListBox)(pane)(1)
+                         Await WaitForAsync(Function() segments.Items.Count > 0)
                          Dim stored = AudioRecordingRepository.GetById(rec.Id)
                          Assert.Equal($"{stored.Segments(0).StartTimestamp} – {stored.Segments(0).EndTimestamp}   {stored.Segments(0).Text}", segments.Items(0))
                          ButtonOf(pane, "Transcription_Insert").PerformClick()
                          Assert.Equal(stored.Transcription, inserted)
-                     End Sub)
+                     End Function)
         Finally
             TranscriptionPaneHostOptions.InsertCallback = Nothing
             AudioRecordingRepository.Delete(rec.Id)
         End Try
-    End Sub
+    End Function
 
     <Fact>
     Public Sub TheSelectedRecordingIsRenamedAndDeletedAfterConfirmation()
         Dim rec = AudioRecordingRepositoryTests.SaveRecording(0)
-        WithPane(Sub(pane)
-                     Dim recordings = Controls(Of ListBox)(pane)(0)
+        WithPane(Async Function(pane)
+                     Dim recordings = Descendants(Of ListBox)(pane)(0)
                      Assert.Equal(rec.Id, DirectCast(recordings.SelectedItem, AudioRecording).Id)
-                     Controls(Of TextBox)(pane).First(Function(box) Not box.Multiline).Text = "Interview"
+                     Descendants(Of TextBox)(pane).First(Function(box) Not box.Multiline).Text = "Interview"
                      ButtonOf(pane, "Audio_Rename").PerformClick()
                      Assert.Equal("Interview", AudioRecordingRepository.GetById(rec.Id).Title)
-                     Dim confirmation = DictationTests.CloseDialogWhenShown()
+                     Dim confirmation = AnswerMessageBox()
                      ButtonOf(pane, "Audio_Delete").PerformClick()
-                     Assert.EndsWith(Loc.Get("Audio_DeleteConfirm"), confirmation.Result)
+                     Assert.EndsWith(Loc.Get("Audio_DeleteConfirm"), Await confirmation)
                      Assert.Null(AudioRecordingRepository.GetById(rec.Id))
                      Assert.DoesNotContain(recordings.Items.Cast(Of AudioRecording)(), Function(r) r.Id = rec.Id)
-                 End Sub)
+                 End Function)
     End Sub
 
     <Fact>
     Public Sub ThePaneIsToggledPerWindowInsideThatWindow()
-        Using first As New Form(), second As New Form()
-            Dim previous = SharedMethods.TaskPanes
-            SharedMethods.TaskPanes = New Microsoft.Office.Tools.CustomTaskPaneCollection(first)
-            Dim active As Form = first
-            TranscriptionPaneManager.ActiveWindowResolver = Function() active
-            Dim context As New TestHost.HostContext()
-            Try
-                TranscriptionPaneManager.Toggle(context)
-                Dim firstPane = TranscriptionPaneManager.Control
-                Assert.Same(first, firstPane.FindForm())
-                active = second
-                TranscriptionPaneManager.Toggle(context)
-                Assert.Same(second, TranscriptionPaneManager.Control.FindForm())
-                TranscriptionPaneManager.Toggle(context)
-                Assert.True(TranscriptionPaneManager.IsVisible)
-                active = first
-                TranscriptionPaneManager.Toggle(context)
-                Assert.False(TranscriptionPaneManager.IsVisible)
-                TranscriptionPaneManager.Toggle(context)
-                Assert.Same(firstPane, TranscriptionPaneManager.Control)
-                Assert.Equal(2, SharedMethods.TaskPanes.Count)
-            Finally
-                TranscriptionPaneManager.RemovePaneFor(first)
-                TranscriptionPaneManager.RemovePaneFor(second)
-                TranscriptionPaneManager.ActiveWindowResolver = Nothing
-                SharedMethods.TaskPanes = previous
-            End Try
-        End Using
+        OnUi(Sub()
+                 Using first As New Form(), second As New Form()
+                     Dim previous = SharedMethods.TaskPanes
+                     SharedMethods.TaskPanes = New Microsoft.Office.Tools.CustomTaskPaneCollection(first)
+                     Dim active As Form = first
+                     TranscriptionPaneManager.ActiveWindowResolver = Function() active
+                     Dim context As New TestHost.HostContext()
+                     Try
+                         TranscriptionPaneManager.Toggle(context)
+                         Dim firstPane = TranscriptionPaneManager.Control
+                         Assert.Same(first, firstPane.FindForm())
+                         active = second
+                         TranscriptionPaneManager.Toggle(context)
+                         Assert.Same(second, TranscriptionPaneManager.Control.FindForm())
+                         TranscriptionPaneManager.Toggle(context)
+                         Assert.True(TranscriptionPaneManager.IsVisible)
+                         active = first
+                         TranscriptionPaneManager.Toggle(context)
+                         Assert.False(TranscriptionPaneManager.IsVisible)
+                         TranscriptionPaneManager.Toggle(context)
+                         Assert.Same(firstPane, TranscriptionPaneManager.Control)
+                         Assert.Equal(2, SharedMethods.TaskPanes.Count)
+                     Finally
+                         TranscriptionPaneManager.RemovePaneFor(first)
+                         TranscriptionPaneManager.RemovePaneFor(second)
+                         TranscriptionPaneManager.ActiveWindowResolver = Nothing
+                         SharedMethods.TaskPanes = previous
+                     End Try
+                 End Using
+             End Sub)
     End Sub
 End Class

@@ -1,3 +1,5 @@
+Imports SharedLibrary
+
 Public Class ReadAloudTests
     <Theory>
     <InlineData("Hello there. How are you? Fine!", "0:Hello there.|13:How are you?|26:Fine!")>
@@ -75,27 +77,19 @@ Public Class ReadAloudTests
             Nothing, options)
     End Function
 
-    Private Shared Sub WaitUntil(condition As Func(Of Boolean))
-        For attempt = 1 To 200
-            If condition() Then Return
-            Thread.Sleep(25)
-        Next
-        Throw New TimeoutException()
-    End Sub
-
     <Fact>
-    Public Sub PipelineStopsTheSentenceBeingPlayed()
+    Public Async Function PipelineStopsTheSentenceBeingPlayed() As Task
         Dim played As New List(Of Integer)
         Using release As New SemaphoreSlim(0), pipeline = HeldPipeline(played, release, New SentencePlaybackOptions())
             Dim run = Task.Run(Function() pipeline.RunAsync(CancellationToken.None))
-            WaitUntil(Function() played.Count = 1)
+            Await WaitForAsync(Function() played.Count = 1)
             pipeline.Stop()
             Assert.True(run.Wait(5000))
             Assert.Equal(ReadAloudState.Stopped, run.Result.State)
             Assert.Equal(0, run.Result.SentenceIndex)
         End Using
         Assert.Equal({0}, played)
-    End Sub
+    End Function
 
     <Fact>
     Public Sub PipelineReportsTheFailedSynthesisAfterPlayingTheSentencesBeforeIt()
@@ -110,12 +104,12 @@ Public Class ReadAloudTests
     End Sub
 
     <Fact>
-    Public Sub PipelinePausesThroughTheDelegatesAndHoldsTheNextSentenceUntilResumed()
+    Public Async Function PipelinePausesThroughTheDelegatesAndHoldsTheNextSentenceUntilResumed() As Task
         Dim played As New List(Of Integer), calls As New List(Of String)
         Dim options As New SentencePlaybackOptions With {.PausePlayback = Sub() calls.Add("pause"), .ResumePlayback = Sub() calls.Add("resume")}
         Using release As New SemaphoreSlim(0), pipeline = HeldPipeline(played, release, options)
             Dim run = Task.Run(Function() pipeline.RunAsync(CancellationToken.None))
-            WaitUntil(Function() played.Count = 1)
+            Await WaitForAsync(Function() played.Count = 1)
             pipeline.Pause()
             Assert.True(pipeline.IsPaused)
             Assert.Equal(ReadAloudState.Paused, pipeline.State)
@@ -128,90 +122,23 @@ Public Class ReadAloudTests
         End Using
         Assert.Equal({0, 1, 2}, played)
         Assert.Equal({"pause", "resume"}, calls)
-    End Sub
+    End Function
 End Class
 
 ''' <summary>Read aloud as the host starts it: ReadAloudService, the window, the playback service and the stand-in's speech.</summary>
 Public Class ReadAloudServiceTests
-    Private Shared _uiThread As Thread
-
-    ''' <summary>
-    ''' Runs the library's UI thread, as the host's, on a thread of its own that runs what is posted to it and
-    ''' pumps its windows' messages for the rest of the test run. (Mono's WindowsFormsSynchronizationContext
-    ''' posts to the first thread that made one, which may be another test's.)
-    ''' </summary>
-    Private Shared Sub UseOwnUiThread()
-        If _uiThread IsNot Nothing Then Return
-        Dim posted As New Collections.Concurrent.BlockingCollection(Of Action)
-        Dim context As New PumpContext(posted)
-        Dim ready As New ManualResetEventSlim()
-        _uiThread = New Thread(Sub()
-                                   SynchronizationContext.SetSynchronizationContext(context)
-                                   UiThread.Initialize()
-                                   ready.Set()
-                                   Dim work As Action = Nothing
-                                   Do
-                                       If posted.TryTake(work, 20) Then work()
-                                       Application.DoEvents()
-                                       SynchronizationContext.SetSynchronizationContext(context)
-                                   Loop
-                               End Sub) With {.IsBackground = True}
-        _uiThread.SetApartmentState(ApartmentState.STA)
-        _uiThread.Start()
-        ready.Wait()
-    End Sub
-
-    Private NotInheritable Class PumpContext
-        Inherits SynchronizationContext
-        Private ReadOnly _posted As Collections.Concurrent.BlockingCollection(Of Action)
-        Public Sub New(posted As Collections.Concurrent.BlockingCollection(Of Action))
-            _posted = posted
-        End Sub
-        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
-            _posted.Add(Sub() d(state))
-        End Sub
-    End Class
-
-    ''' <summary>Awaits library work off the test thread, whose context may post back to it (see UseOwnUiThread).</summary>
-    Private Shared Function Await_(Of T)(work As Func(Of Task(Of T))) As T
-        Return Task.Run(work).Result
-    End Function
-
+    ''' <summary>The toggle as the host's button calls it, on the UI thread.</summary>
     Private Shared Function Toggle(context As ISharedContext, text As String) As ReadAloudResult
-        Return Await_(Function() ReadAloudService.ToggleReadAloudAsync(context, text))
+        Return OnUi(Function() ReadAloudService.ToggleReadAloudAsync(context, text))
     End Function
-
-    Private Shared Sub SignIn()
-        TestHost.EnsureBackend()
-        If AppSession.Auth.IsAuthenticated Then Return
-        Dim answer = JObject.Parse(Await_(Function() AppSession.Auth.LoginAsync("ada@example.test", "correct horse")))
-        AppSession.Auth.SetDirectLoginToken(answer.Value(Of String)("access_token"), answer.Value(Of String)("refresh_token"))
-    End Sub
 
     Private Shared Function OpenForm(title As String) As Form
         Return Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.Text = title)
     End Function
 
     Private Shared Function LabelTexts(form As Form) As List(Of String)
-        Return DirectCast(form.Invoke(Function() Descendants(form).OfType(Of Label)().Select(Function(l) l.Text).ToList()), List(Of String))
+        Return DirectCast(form.Invoke(Function() Descendants(Of Label)(form).Select(Function(l) l.Text).ToList()), List(Of String))
     End Function
-
-    Private Shared Iterator Function Descendants(parent As Control) As IEnumerable(Of Control)
-        For Each child As Control In parent.Controls
-            Yield child
-            For Each grandChild In Descendants(child)
-                Yield grandChild
-            Next
-        Next
-    End Function
-
-    Private Shared Sub WaitUntil(condition As Func(Of Boolean))
-        For attempt = 1 To 400
-            If condition() Then Return
-            Thread.Sleep(50)
-        Next
-        Throw New TimeoutException()
-    End Sub
 
     <Fact>
     Public Sub ToggleWithoutTextReportsNoText()
@@ -222,30 +149,24 @@ Public Class ReadAloudServiceTests
     End Sub
 
     <Fact>
-    Public Sub ToggleWithoutATextToSpeechModelReportsNoModel()
+    Public Async Function ToggleWithoutATextToSpeechModelReportsNoModel() As Task
         ' Signed out, the models are forgotten; the sign-in dialog is closed unanswered.
-        TestHost.EnsureBackend()
-        Task.Run(Function() AppSession.SignOutAsync()).Wait()
-        Dim closer = Task.Run(Sub()
-                                  WaitUntil(Function() OpenForm(Loc.Get("Login_Title")) IsNot Nothing)
-                                  Dim login = OpenForm(Loc.Get("Login_Title"))
-                                  login.Invoke(New Action(AddressOf login.Close))
-                              End Sub)
+        Await SignOutAsync()
+        Dim closer = AnswerDialog(Of LoginForm)(Sub(login) login.Invoke(New Action(AddressOf login.Close)))
         Try
             Dim result = Toggle(New HostContext(), "Read this.")
             Assert.Equal(ReadAloudStatus.NoModel, result.Status)
             Assert.Equal(Loc.Get("ReadAloud_NoModel"), result.Message)
             Assert.False(ReadAloudManager.IsActive)
-            closer.Wait()
+            Await closer
         Finally
             AppSession.ResetAuthPromptCancellation()
         End Try
-    End Sub
+    End Function
 
     <Fact>
-    Public Sub ToggleOpensTheWindowWhichShowsTheFailedPlaybackAndASecondToggleStops()
-        SignIn()
-        UseOwnUiThread()
+    Public Async Function ToggleOpensTheWindowWhichShowsTheFailedPlaybackAndASecondToggleStops() As Task
+        Assert.True(Await SignInAsync())
         Dim context As New HostContext()
         Dim started = Toggle(context, "  First sentence. Second one!  ")
         Assert.Equal(ReadAloudStatus.Started, started.Status)
@@ -254,10 +175,10 @@ Public Class ReadAloudServiceTests
 
         ' The first sentence is synthesized by the stand-in; its playback fails, as no audio device exists here.
         Dim failedPrefix = String.Format(Loc.Get("ReadAloud_ErrorPrefix"), "")
-        WaitUntil(Function()
-                      Dim window = OpenForm(Loc.Get("ReadAloud_WindowTitle"))
-                      Return window IsNot Nothing AndAlso LabelTexts(window).Any(Function(t) t.StartsWith(failedPrefix) AndAlso t.Length > failedPrefix.Length)
-                  End Function)
+        Await WaitForAsync(Function()
+                               Dim window = OpenForm(Loc.Get("ReadAloud_WindowTitle"))
+                               Return window IsNot Nothing AndAlso LabelTexts(window).Any(Function(t) t.StartsWith(failedPrefix) AndAlso t.Length > failedPrefix.Length)
+                           End Function)
         Assert.Contains(Loc.Get("ReadAloud_StatusFailed"), LabelTexts(OpenForm(Loc.Get("ReadAloud_WindowTitle"))))
         Dim final = TextToSpeechPlaybackService.LastProgress
         Assert.Equal(ReadAloudState.Failed, final.State)
@@ -267,16 +188,16 @@ Public Class ReadAloudServiceTests
         Dim stopped = Toggle(context, "")
         Assert.Equal(ReadAloudStatus.Stopped, stopped.Status)
         Assert.False(ReadAloudManager.IsActive)
-        WaitUntil(Function() OpenForm(Loc.Get("ReadAloud_WindowTitle")) Is Nothing)
-    End Sub
+        Await WaitForAsync(Function() OpenForm(Loc.Get("ReadAloud_WindowTitle")) Is Nothing)
+    End Function
 
     <Fact>
-    Public Sub TheStandInSynthesizesASentenceAsMp3()
-        SignIn()
-        Dim audio = Await_(Function() LiteLLMTextToSpeechClient.GenerateSpeechAsync("Hello from the test.", "speech-1"))
+    Public Async Function TheStandInSynthesizesASentenceAsMp3() As Task
+        Assert.True(Await SignInAsync())
+        Dim audio = Await LiteLLMTextToSpeechClient.GenerateSpeechAsync("Hello from the test.", "speech-1")
         ' An MPEG audio frame starts with eleven set bits.
         Assert.True(audio.Length > 1000)
         Assert.Equal(&HFF, CInt(audio(0)))
         Assert.Equal(&HE0, audio(1) And &HE0)
-    End Sub
+    End Function
 End Class

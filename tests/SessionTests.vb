@@ -16,11 +16,16 @@ Public Class SessionTests
         Assert.False(AppSession.Auth.IsAuthenticated)
     End Function
 
+    ''' <summary>The control of that name on the form.</summary>
+    Private Shared Function Find(Of TControl As Control)(form As Form, name As String) As TControl
+        Return Descendants(Of TControl)(form).Single(Function(c) c.Name = name)
+    End Function
+
     <Fact>
     Public Async Function TheSignInDialogReportsAWrongPasswordThenSignsIn() As Task
         Await SignOutAsync()
         Dim reported As String = Nothing
-        Dim answering = AnswerForm(Of LoginForm)(
+        Dim answering = AnswerDialog(Of LoginForm)(
             Sub(form)
                 Dim signIn = Find(Of Button)(form, "btnSignIn")
                 Dim errorLine = Find(Of Label)(form, "lblError")
@@ -29,7 +34,7 @@ Public Class SessionTests
                                 Find(Of TextBox)(form, "txtPassword").Text = "wrong"
                                 signIn.PerformClick()
                             End Sub)
-                WaitOn(form, Function() errorLine.Text = Loc.Get("Login_InvalidCredentials"))
+                WaitForAsync(Function() CStr(form.Invoke(Function() errorLine.Text)) = Loc.Get("Login_InvalidCredentials")).Wait()
                 reported = CStr(form.Invoke(Function() errorLine.Text))
                 form.Invoke(Sub()
                                 Find(Of TextBox)(form, "txtPassword").Text = Password
@@ -37,7 +42,7 @@ Public Class SessionTests
                             End Sub)
             End Sub)
 
-        Dim ok = OnUiThread(Function() AppSession.EnsureAuthenticatedAsync(True))
+        Dim ok = OnUi(Function() AppSession.EnsureAuthenticatedAsync(True))
         Await answering
 
         Assert.Equal(Loc.Get("Login_InvalidCredentials"), reported)
@@ -48,8 +53,8 @@ Public Class SessionTests
     <Fact>
     Public Async Function ACancelledDialogIsNotShownAgainUntilTheCancellationIsReset() As Task
         Await SignOutAsync()
-        Dim cancelling = AnswerForm(Of LoginForm)(Sub(form) form.Invoke(Sub() form.Close()))
-        Assert.False(OnUiThread(Function() AppSession.EnsureAuthenticatedAsync(True)))
+        Dim cancelling = AnswerDialog(Of LoginForm)(Sub(form) form.Invoke(Sub() form.Close()))
+        Assert.False(OnUi(Function() AppSession.EnsureAuthenticatedAsync(True)))
         Await cancelling
 
         ' No dialog now: the call returns at once.

@@ -101,7 +101,7 @@ Public Class WritingStyleTests
     Public Async Function TheWindowCreatesAStyleAndMakesItTheDefault() As Task
         Await SignInWithoutStylesAsync()
 
-        Dim labels = OnUiThread(
+        Dim labels = OnUi(
             Async Function()
                 Using form As New WritingStyleManagerForm(False)
                     form.Show()
@@ -111,13 +111,9 @@ Public Class WritingStyleTests
                     form.Controls.OfType(Of TextBox)().First(Function(t) Not t.Multiline).Text = "Letters"
                     form.Controls.OfType(Of TextBox)().Single(Function(t) t.Multiline).Text = "Sign with kind regards."
                     button("WritingStyle_Btn_Save").PerformClick()
-                    While WritingStyleStore.OwnedStyleCount() = 0 OrElse Not button("WritingStyle_Btn_SetDefault").Enabled
-                        Await Task.Delay(20)
-                    End While
+                    Await WaitForAsync(Function() WritingStyleStore.OwnedStyleCount() > 0 AndAlso button("WritingStyle_Btn_SetDefault").Enabled)
                     button("WritingStyle_Btn_SetDefault").PerformClick()
-                    While WritingStyleStore.DefaultStyleId Is Nothing OrElse Not button("WritingStyle_Btn_Delete").Enabled
-                        Await Task.Delay(20)
-                    End While
+                    Await WaitForAsync(Function() WritingStyleStore.DefaultStyleId IsNot Nothing AndAlso button("WritingStyle_Btn_Delete").Enabled)
                     Return list.Items.Cast(Of String)().ToList()
                 End Using
             End Function)
