@@ -104,7 +104,7 @@ Public Class DictationTests
         Try
             Dim inserted As New List(Of String)
             Dim message = AnswerMessageBox()
-            OnUi(Sub() DictationManager.Start(New TestHost.HostContext(), AddressOf inserted.Add))
+            OnUi(Sub() DictationManager.Start(New HostExample.HostContext(), AddressOf inserted.Add))
             Assert.Equal(Loc.Get("Dictation_DialogTitle") & ": " & Loc.Get(messageKey), message.Result)
             Assert.Empty(Application.OpenForms.OfType(Of DictationOverlay)())
         Finally
@@ -131,7 +131,7 @@ Public Class AudioTranscriptionTests
     Public Async Function ARecordingIsTranscribedAndKeepsItsTextAndSegments() As Task
         Assert.True(Await SignInAsync())
         Dim rec = AudioRecordingRepositoryTests.SaveRecording(0, SpeechWav("hello world. open the window please."))
-        Dim result = Await AudioTranscriptionService.TranscribeWithSegmentsAsync(rec, New TestHost.HostContext With {.INI_LiteLLMTranscriptionModel = "transcribe-1"})
+        Dim result = Await AudioTranscriptionService.TranscribeWithSegmentsAsync(rec, New HostExample.HostContext With {.INI_LiteLLMTranscriptionModel = "transcribe-1"})
         Assert.False(String.IsNullOrWhiteSpace(result.Text))
         Assert.NotEmpty(result.Segments)
         Assert.True(result.Segments(0).EndSec > result.Segments(0).StartSec)
@@ -148,7 +148,7 @@ Public Class AudioTranscriptionTests
         Dim rec = AudioRecordingRepositoryTests.SaveRecording(0)
         Try
             For attempt = 1 To 2
-                Await Assert.ThrowsAsync(Of InvalidOperationException)(Function() AudioTranscriptionService.TranscribeAsync(rec, New TestHost.HostContext()))
+                Await Assert.ThrowsAsync(Of InvalidOperationException)(Function() AudioTranscriptionService.TranscribeAsync(rec, New HostExample.HostContext()))
             Next
         Finally
             AppSession.LiteLLMTranscriptionModels = saved
@@ -165,7 +165,7 @@ Public Class TranscriptionPaneTests
     ''' <summary>Runs the test on the UI thread with a pane of its own in a shown window.</summary>
     Private Shared Sub WithPane(test As Func(Of TranscriptionPaneControl, Task))
         OnUi(Async Function()
-                 Using host As New Form With {.ClientSize = New Drawing.Size(420, 650)}, pane As New TranscriptionPaneControl(New TestHost.HostContext()) With {.Dock = DockStyle.Fill}
+                 Using host As New Form With {.ClientSize = New Drawing.Size(420, 650)}, pane As New TranscriptionPaneControl(New HostExample.HostContext()) With {.Dock = DockStyle.Fill}
                      host.Controls.Add(pane)
                      host.Show()
                      Await test(pane)
@@ -222,7 +222,7 @@ Public Class TranscriptionPaneTests
                      SharedMethods.TaskPanes = New Microsoft.Office.Tools.CustomTaskPaneCollection(first)
                      Dim active As Form = first
                      TranscriptionPaneManager.ActiveWindowResolver = Function() active
-                     Dim context As New TestHost.HostContext()
+                     Dim context As New HostExample.HostContext()
                      Try
                          TranscriptionPaneManager.Toggle(context)
                          Dim firstPane = TranscriptionPaneManager.Control

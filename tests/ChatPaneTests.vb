@@ -11,7 +11,7 @@ Public Class ChatPaneTests
     Private Shared Sub WithPane(test As Func(Of GeneralChatPaneControl, ChatSession, Task))
         OnUi(Async Function()
                  Assert.True(Await SignInAsync())
-                 Dim context As New HostContext()
+                 Dim context As New HostExample.HostContext()
                  Await test(New GeneralChatPaneControl(context), SessionRegistry.GetChatSession(context))
              End Function)
     End Sub
@@ -187,7 +187,7 @@ Public Class ChatPaneTests
 
     <Fact>
     Public Sub PanesOfTwoWindowsKeepTwoSessionsAndOneWindowOne()
-        Dim context As New HostContext()
+        Dim context As New HostExample.HostContext()
         Dim first As New Object()
         Dim second As New Object()
         OnUi(Sub()
@@ -215,7 +215,7 @@ Public Class ChatPaneTests
         OnUi(Async Function()
                  Dim failure As String = Nothing
                  Using form As New Form()
-                     Dim pane As New GeneralChatPaneControl(New HostContext())
+                     Dim pane As New GeneralChatPaneControl(New HostExample.HostContext())
                      AddHandler pane.InitializationFailed, Sub(s, message) failure = message
                      form.Controls.Add(pane)
                      form.Show()

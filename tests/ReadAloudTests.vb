@@ -142,7 +142,7 @@ Public Class ReadAloudServiceTests
 
     <Fact>
     Public Sub ToggleWithoutTextReportsNoText()
-        Dim result = Toggle(New HostContext(), " " & vbCrLf & vbTab)
+        Dim result = Toggle(New HostExample.HostContext(), " " & vbCrLf & vbTab)
         Assert.Equal(ReadAloudStatus.NoText, result.Status)
         Assert.Equal(Loc.Get("ReadAloud_NoText"), result.Message)
         Assert.False(ReadAloudManager.IsActive)
@@ -154,7 +154,7 @@ Public Class ReadAloudServiceTests
         Await SignOutAsync()
         Dim closer = AnswerDialog(Of LoginForm)(Sub(login) login.Invoke(New Action(AddressOf login.Close)))
         Try
-            Dim result = Toggle(New HostContext(), "Read this.")
+            Dim result = Toggle(New HostExample.HostContext(), "Read this.")
             Assert.Equal(ReadAloudStatus.NoModel, result.Status)
             Assert.Equal(Loc.Get("ReadAloud_NoModel"), result.Message)
             Assert.False(ReadAloudManager.IsActive)
@@ -167,7 +167,7 @@ Public Class ReadAloudServiceTests
     <Fact>
     Public Async Function ToggleOpensTheWindowWhichShowsTheFailedPlaybackAndASecondToggleStops() As Task
         Assert.True(Await SignInAsync())
-        Dim context As New HostContext()
+        Dim context As New HostExample.HostContext()
         Dim started = Toggle(context, "  First sentence. Second one!  ")
         Assert.Equal(ReadAloudStatus.Started, started.Status)
         Assert.True(ReadAloudManager.IsActive)

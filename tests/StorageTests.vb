@@ -6,7 +6,7 @@ Public Class StorageTests
     Public Sub SavedPreferenceComesBackAndApplyPutsItIntoTheContext()
         Assert.True(LocalPreferences.SaveValue("Word", "DictationCadence", "fast"))
         Assert.Equal("fast", LocalPreferences.Load("word")("DictationCadence"))
-        Dim context As ISharedContext = New HostContext With {.RDV = "Microsoft Word 16"}
+        Dim context As ISharedContext = New HostExample.HostContext With {.RDV = "Microsoft Word 16"}
         LocalPreferences.Apply(context)
         Assert.Equal("fast", context.INI_DictationCadence)
     End Sub

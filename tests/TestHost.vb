@@ -4,8 +4,8 @@ Imports System.Diagnostics
 <Assembly: TestHost.UiThreadFirst>
 
 ''' <summary>
-''' Shared test set-up: the backend stand-in started once on the port of App.config, the host's UI
-''' thread, and a context that stands for the Office add-in's.
+''' Shared test set-up: the backend stand-in started once on the port of App.config, and the host's UI
+''' thread. The context that stands for the Office add-in's is the example host's (HostExample.HostContext).
 ''' </summary>
 Public Module TestHost
     ''' <summary>The port of the stand-in: the one App.config's SyravioApiUrl names.</summary>
@@ -149,12 +149,4 @@ Public Module TestHost
         Next
         Return found
     End Function
-
-    Public Class HostContext
-        Implements ISharedContext
-        Public Property RDV As String = "Word" Implements ISharedContext.RDV
-        Public Property INI_LiteLLMTranscriptionModel As String Implements ISharedContext.INI_LiteLLMTranscriptionModel
-        Public Property INI_LiteLLMTextToSpeechModel As String Implements ISharedContext.INI_LiteLLMTextToSpeechModel
-        Public Property INI_DictationCadence As String Implements ISharedContext.INI_DictationCadence
-    End Class
 End Module
