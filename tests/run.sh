@@ -1,10 +1,9 @@
 #!/usr/bin/env bash
-# Builds the library, the stand-ins, the example and the tests, then runs the tests under Mono and Xvfb.
+# Builds the tests and with them the library, the stand-ins and the example, then runs the tests under Mono and Xvfb.
 # Extra arguments go to the xunit console runner (e.g. -class TestClassName).
 set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build tests/Tests.vbproj -nologo -v q
-dotnet build examples/HostExample/HostExample.vbproj -nologo -v q
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 data=$(mktemp -d)   # the per-user folders and Mono's registry go here, not into the real profile
 results="$data/results.xml"
