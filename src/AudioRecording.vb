@@ -203,6 +203,7 @@ End Module
 Public Module AudioRecordingsWatcher
     Private _watcher As IO.FileSystemWatcher
     Private _debounce As System.Windows.Forms.Timer
+    Private _debounceSync As SynchronizationContext
     Private ReadOnly _gate As New Object()
     Private _started As Boolean = False
     ''' <summary>
@@ -250,9 +251,11 @@ Public Module AudioRecordingsWatcher
                 AddHandler _watcher.Renamed, AddressOf OnRenamed
                 _watcher.EnableRaisingEvents = True
 
-                ' A Windows Forms timer ticks on the message loop of the thread that created it,
-                ' which is the first subscriber's thread.
+                ' A Windows Forms timer ticks on the message loop of the thread that starts it. The
+                ' file events come on pool threads, so every restart is posted to this thread, the
+                ' first subscriber's.
                 _debounce = New System.Windows.Forms.Timer() With {.Interval = 250}
+                _debounceSync = SynchronizationContext.Current
                 AddHandler _debounce.Tick, AddressOf OnDebounceTick
                 _started = True
             Catch
@@ -270,6 +273,11 @@ Public Module AudioRecordingsWatcher
     End Sub
 
     Private Sub BumpDebounce()
+        Dim sync = _debounceSync
+        If sync Is Nothing Then RestartDebounce() Else sync.Post(Sub(state) RestartDebounce(), Nothing)
+    End Sub
+
+    Private Sub RestartDebounce()
         SyncLock _gate
             If _debounce Is Nothing Then Return
             Try

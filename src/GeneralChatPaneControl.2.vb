@@ -6,11 +6,13 @@ Imports System.Threading.Tasks
 Partial Public Class GeneralChatPaneControl
     Inherits WebPaneHost
 
-    Private Async Function RefreshRuntimeAsync(modelId As String) As Task
+    Private Async Function RefreshRuntimeAsync(modelId As String) As Task(Of Boolean)
         Try
             Await AppSession.RefreshRuntimeForModelAsync(modelId, _session.PartitionId)
+            Return True
         Catch ex As Exception
             PostJson(New With {.type = "history.error", .message = "Failed to switch model: " & ex.Message})
+            Return False
         End Try
     End Function
 

@@ -121,10 +121,7 @@ Partial Public Class GeneralChatPaneControl
             Case "stop"
                 _sendCts?.Cancel()
             Case "model"
-                Dim modelId = message.Value(Of String)("id")
-                _session.SelectedModelId = modelId
-                ' Not awaited: a failed switch is posted to the page by RefreshRuntimeAsync itself.
-                RefreshRuntimeAsync(modelId)
+                SwitchModel(message.Value(Of String)("id"))
             Case "option"
                 SetOptionFromPage(message.Value(Of String)("name"), message.Value(Of Boolean)("value"))
             Case "question-answer"
@@ -193,10 +190,21 @@ Partial Public Class GeneralChatPaneControl
         End Select
     End Sub
 
+    ''' <summary>The session takes the model once its runtime is in force; a failed switch (which
+    ''' RefreshRuntimeAsync posts to the page) leaves it on its model, and the page is shown that one.</summary>
+    Private Async Sub SwitchModel(modelId As String)
+        If Await RefreshRuntimeAsync(modelId) Then
+            _session.SelectedModelId = modelId
+        Else
+            Session_ModelChanged(_session, EventArgs.Empty)
+        End If
+    End Sub
+
+    ''' <summary>The page's Sign in is an explicit prompt: it shows the dialog after an earlier cancel too.</summary>
     Private Async Sub ChangeSignIn(signIn As Boolean)
         Try
             If signIn Then
-                Await AppSession.EnsureAuthenticatedAsync(True)
+                Await AppSession.PromptForSignInAfterAuthenticationFailureAsync()
             Else
                 Await AppSession.SignOutAsync()
             End If
@@ -237,6 +245,10 @@ Partial Public Class GeneralChatPaneControl
 
     Private Sub Session_StreamEnded(sender As Object, e As StreamEventArgs)
         PostJson(New With {.type = "stream-end", .id = e.StreamId})
+    End Sub
+
+    Private Sub Auth_StateChanged(isAuthenticated As Boolean)
+        PushAuthState()
     End Sub
 
     Private Sub Mic_StateChanged(sender As Object, state As AudioRecorderState)

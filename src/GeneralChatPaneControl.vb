@@ -213,6 +213,9 @@ Partial Public Class GeneralChatPaneControl
         AddHandler _mic.LevelChanged, AddressOf Mic_LevelChanged
         AddHandler _mic.TextTranscribed, AddressOf Mic_TextTranscribed
         AddHandler _mic.ErrorOccurred, AddressOf Mic_ErrorOccurred
+        ' The page follows the sign-in state, however it changes, while this pane lives.
+        AuthStateWatcher.Subscribe(AddressOf Auth_StateChanged)
+        AddHandler Disposed, Sub(s, e) AuthStateWatcher.Unsubscribe(AddressOf Auth_StateChanged)
 
         _recordingBridge = New ChatRecordingBridge(Me, AddressOf OnRecordingSaved)
 

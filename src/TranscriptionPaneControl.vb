@@ -92,6 +92,7 @@ Public Class TranscriptionPaneControl
             _status.Text = Loc.Get("Transcription_StatusNoModels")
             Return
         End If
+        If _status.Text = Loc.Get("Transcription_StatusNoModels") Then _status.Text = ""
         Dim preferred = models.FindIndex(Function(m) String.Equals(m, _context.INI_LiteLLMTranscriptionModel, StringComparison.OrdinalIgnoreCase))
         _models.SelectedIndex = Math.Max(0, preferred)
         _context.INI_LiteLLMTranscriptionModel = models(_models.SelectedIndex)

@@ -198,6 +198,32 @@ Public Class TranscriptionPaneTests
     End Function
 
     <Fact>
+    Public Sub ARecordingSavedWhileThePaneIsOpenIsListed()
+        WithPane(Async Function(pane)
+                     Dim recordings = Descendants(Of ListBox)(pane)(0)
+                     Dim rec = AudioRecordingRepositoryTests.SaveRecording(0)
+                     Try
+                         Await WaitForAsync(Function() recordings.Items.Cast(Of AudioRecording)().Any(Function(r) r.Id = rec.Id))
+                     Finally
+                         AudioRecordingRepository.Delete(rec.Id)
+                     End Try
+                 End Function)
+    End Sub
+
+    <Fact>
+    Public Async Function TheNoModelsNoticeGoesOnceThereAreModels() As Task
+        Await SignOutAsync()
+        Dim noModels = Loc.Get("Transcription_StatusNoModels")
+        WithPane(Async Function(pane)
+                     Await pane.RefreshModelsAsync()
+                     Assert.Contains(Descendants(Of Label)(pane), Function(label) label.Text = noModels)
+                     Assert.True(Await SignInAsync())
+                     Await pane.RefreshModelsAsync()
+                     Assert.DoesNotContain(Descendants(Of Label)(pane), Function(label) label.Text = noModels)
+                 End Function)
+    End Function
+
+    <Fact>
     Public Sub TheSelectedRecordingIsRenamedAndDeletedAfterConfirmation()
         Dim rec = AudioRecordingRepositoryTests.SaveRecording(0)
         WithPane(Async Function(pane)

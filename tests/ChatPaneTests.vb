@@ -23,7 +23,7 @@ Public Class ChatPaneTests
     End Function
 
     ''' <summary>Delivers a message of the page to the pane, as WebView2 would.</summary>
-    Private Shared Sub FromPage(pane As WebPaneHost, json As String)
+    Friend Shared Sub FromPage(pane As WebPaneHost, json As String)
         GetType(WebPaneHost).GetMethod("ReceiveMessage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pane, New Object() {json})
     End Sub
 
@@ -61,6 +61,31 @@ Public Class ChatPaneTests
                 Dim stored = Await StoredAsync(session)
                 Assert.Contains(stored, Function(m) m.Value(Of String)("sender") = "Machine" AndAlso m.Value(Of String)("text") = "Hello there, dear friend")
             End Function)
+    End Sub
+
+    <Fact>
+    Public Sub TheSessionTakesAModelOnlyOnceTheBackendSwitchedToIt()
+        WithPane(
+            Async Function(pane, session)
+                FromPage(pane, "{""type"":""model"",""id"":""chat-large""}")
+                Await WaitForAsync(Function() session.SelectedModelId = "chat-large")
+
+                FromPage(pane, "{""type"":""model"",""id"":""no-such-model""}")
+                Await Task.Delay(500)
+                Assert.Equal("chat-large", session.SelectedModelId)
+                Assert.Equal("chat-large", AppSession.SelectedModel)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub ThePaneFollowsTheSignInStateWhileItLives()
+        Dim subscribers = DirectCast(GetType(AuthStateWatcher).GetField("_subscribers", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), List(Of Action(Of Boolean)))
+        OnUi(Sub()
+                 Dim pane As New GeneralChatPaneControl(New HostExample.HostContext())
+                 Assert.Contains(subscribers, Function(handler) handler.Target Is pane)
+                 pane.Dispose()
+                 Assert.DoesNotContain(subscribers, Function(handler) handler.Target Is pane)
+             End Sub)
     End Sub
 
     <Theory>

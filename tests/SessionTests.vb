@@ -51,7 +51,7 @@ Public Class SessionTests
     End Function
 
     <Fact>
-    Public Async Function ACancelledDialogIsNotShownAgainUntilTheCancellationIsReset() As Task
+    Public Async Function ACancelledDialogIsNotShownAgainUntilTheUserAsksToSignIn() As Task
         Await SignOutAsync()
         Dim cancelling = AnswerDialog(Of LoginForm)(Sub(form) form.Invoke(Sub() form.Close()))
         Assert.False(OnUi(Function() AppSession.EnsureAuthenticatedAsync(True)))
@@ -60,6 +60,16 @@ Public Class SessionTests
         ' No dialog now: the call returns at once.
         Assert.False(Await AppSession.EnsureAuthenticatedAsync(True))
         Assert.False(Application.OpenForms.OfType(Of LoginForm)().Any())
+
+        ' The chat page's Sign in asks again.
+        Dim shown = False
+        Dim asking = AnswerDialog(Of LoginForm)(Sub(form)
+                                                    shown = True
+                                                    form.Invoke(Sub() form.Close())
+                                                End Sub)
+        OnUi(Sub() ChatPaneTests.FromPage(New GeneralChatPaneControl(New HostExample.HostContext()), "{""type"":""sign-in""}"))
+        Await asking
+        Assert.True(shown)
     End Function
 
     <Fact>
