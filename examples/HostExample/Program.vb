@@ -44,10 +44,22 @@ Public Class HostForm
         TranscriptionPaneManager.ActiveWindowResolver = Function() Me
         TranscriptionPaneHostOptions.InsertCallback = Sub(text) _document.SelectedText = text
 
-        AddButton("Sign in", Async Sub() ShowStatus(If(Await AppSession.EnsureAuthenticatedAsync(True), "Signed in", "Not signed in")))
+        ' The chat pane is made hidden, with the host's part of a turn: the context block and the answer's edit commands.
+        Dim chat = CopilotPaneManager.Show(_context)
+        chat.BuildContextPrefix = Function(text) If(chat.IncludeSelection, _document.SelectedText, If(chat.IncludeDocument, _document.Text, Nothing))
+        chat.ExecuteCommands = AddressOf ApplyEditCommands
+        CopilotPaneManager.Hide()
+
+        ' A press of Sign in is an explicit prompt: it shows the dialog after an earlier cancel too.
+        AddButton("Sign in", Async Sub() ShowStatus(If(Await AppSession.PromptForSignInAfterAuthenticationFailureAsync(), "Signed in", "Not signed in")))
         AddButton("Sign out", Async Sub()
-                                  Await AppSession.SignOutAsync()
-                                  ShowStatus("Signed out")
+                                  Try
+                                      Await AppSession.SignOutAsync()
+                                      ShowStatus("Signed out")
+                                  Catch ex As Exception
+                                      ' The local session is cleared all the same.
+                                      ShowStatus("Signed out here; the server was not told: " & ex.Message)
+                                  End Try
                               End Sub)
         AddButton("Chat", Sub() CopilotPaneManager.Toggle(_context))
         AddButton("Ask chat", Sub() CopilotPaneManager.Show(_context)?.SendUserMessageWithModel(Nothing, If(_document.SelectionLength > 0, _document.SelectedText, _document.Text)))
@@ -55,12 +67,21 @@ Public Class HostForm
         AddButton("Dictation", Sub() DictationManager.Start(_context, Sub(text) _document.SelectedText = text))
         AddButton("Read aloud", Async Sub() ShowStatus((Await ReadAloudService.ToggleReadAloudAsync(_context, _document.SelectedText)).Message))
         AddButton("Writing styles", Async Sub()
-                                        Dim live = AppSession.Auth.IsAuthenticated AndAlso Await WritingStyleStore.EnsureLoadedAsync()
+                                        ' The store falls back to its cache when the server can't be used: the window is then read-only.
+                                        Dim live = Await WritingStyleStore.EnsureLoadedAsync()
                                         Using styles As New WritingStyleManagerForm(Not live)
                                             styles.ShowDialog(Me)
                                         End Using
                                     End Sub)
         AddButton("Web-pane test", Sub() WebPaneBootstrapTest.Show())
+    End Sub
+
+    ''' <summary>Runs an answer's edit commands on the text box: each payload replaces the selection, or the whole text when nothing is selected.</summary>
+    Private Sub ApplyEditCommands(response As String)
+        For Each edit In LLMEditCommands.Parse(response)
+            If _document.SelectionLength = 0 Then _document.SelectAll()
+            _document.SelectedText = edit.Payload
+        Next
     End Sub
 
     Private Sub ShowStatus(message As String)
