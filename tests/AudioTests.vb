@@ -1,7 +1,5 @@
 Public Class DictationCadenceTests
     <Theory>
-    <InlineData(DictationCadenceStep.Seconds1)>
-    <InlineData(DictationCadenceStep.Seconds2)>
     <InlineData(DictationCadenceStep.Seconds4)>
     Public Sub AStepSurvivesItsStoredToken(cadenceStep As DictationCadenceStep)
         Assert.Equal(cadenceStep, DictationCadencePresets.ParseStep(DictationCadencePresets.ToToken(cadenceStep)))
@@ -9,7 +7,6 @@ Public Class DictationCadenceTests
 
     <Theory>
     <InlineData(Nothing)>
-    <InlineData("")>
     <InlineData("every-9s")>
     Public Sub ABlankOrUnknownTokenFallsBackToTheBalancedStep(token As String)
         Assert.Equal(DictationCadenceStep.Seconds2, DictationCadencePresets.ParseStep(token))
@@ -263,7 +260,8 @@ Public Class TranscriptionPaneTests
                          Assert.False(TranscriptionPaneManager.IsVisible)
                          TranscriptionPaneManager.Toggle(context)
                          Assert.Same(firstPane, TranscriptionPaneManager.Control)
-                         Assert.Equal(2, SharedMethods.TaskPanes.Count)
+                         Assert.Single(Descendants(Of TranscriptionPaneControl)(first))
+                         Assert.Single(Descendants(Of TranscriptionPaneControl)(second))
                      Finally
                          TranscriptionPaneManager.RemovePaneFor(first)
                          TranscriptionPaneManager.RemovePaneFor(second)

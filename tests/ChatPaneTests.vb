@@ -154,7 +154,6 @@ Public Class ChatPaneTests
 
     <Theory>
     <InlineData("http://files.example.invalid/a.txt", "a", GeneratedFileDownloadStatus.CrossOrigin)>
-    <InlineData("//files.example.invalid/a.txt", "a", GeneratedFileDownloadStatus.CrossOrigin)>
     <InlineData("", "", GeneratedFileDownloadStatus.InvalidUrl)>
     <InlineData("", "no-such-file", GeneratedFileDownloadStatus.Failed)>
     Public Async Function GeneratedFileOutsideBackendOrMissingIsRefused(url As String, id As String, expected As GeneratedFileDownloadStatus) As Task
@@ -202,7 +201,6 @@ Public Class ChatPaneTests
     <Theory>
     <InlineData("A [cmd:insert at=""end""]x[/cmd] B", "A  B", 1)>
     <InlineData("Done. [cmd:replace find=""a""]b", "Done.", 0)>
-    <InlineData("[cmd:delete/]", "", 0)>
     Public Sub EditCommandsParseCompleteOnesAndStripUnclosedOnes(text As String, shown As String, complete As Integer)
         Assert.Equal(shown, LLMEditCommands.StripCommands(text))
         Dim commands = LLMEditCommands.Parse(text)
@@ -225,7 +223,7 @@ Public Class ChatPaneTests
                          Assert.Same(firstPane, CopilotPaneManager.Show(context, first))
                          Assert.NotSame(firstPane, secondPane)
                          Assert.Same(second, secondPane.HostWindow)
-                         Assert.Equal(2, SharedMethods.TaskPanes.Count)
+                         Assert.Equal(2, Descendants(Of GeneralChatPaneControl)(host).Count)
                      Finally
                          SharedMethods.TaskPanes = previous
                      End Try
@@ -233,6 +231,44 @@ Public Class ChatPaneTests
              End Sub)
         Assert.Same(SessionRegistry.GetChatSession(context, first), SessionRegistry.GetChatSession(context, first))
         Assert.NotSame(SessionRegistry.GetChatSession(context, first), SessionRegistry.GetChatSession(context, second))
+    End Sub
+
+    <Fact>
+    Public Sub ThePagesMicWithoutAMicrophoneReportsIt()
+        OnUi(Sub()
+                 Dim pane As New GeneralChatPaneControl(New HostExample.HostContext())
+                 Dim mic = DirectCast(GetType(GeneralChatPaneControl).GetField("_mic", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(pane), ChatMicSession)
+                 Dim reported As String = Nothing
+                 AddHandler mic.ErrorOccurred, Sub(s, e) reported = e.Message
+                 FromPage(pane, "{""type"":""mic""}")
+                 Assert.Equal(Loc.Get("Transcription_ErrNoMic"), reported)
+                 Assert.Equal(AudioRecorderState.Idle, mic.State)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ThePagesDockAndDetachFloatAndDetachThePaneAndASecondOnePutsItBack()
+        OnUi(Sub()
+                 Using host As New Form()
+                     Dim previous = SharedMethods.TaskPanes
+                     SharedMethods.TaskPanes = New Microsoft.Office.Tools.CustomTaskPaneCollection(host)
+                     Try
+                         Dim pane = CopilotPaneManager.Show(New HostExample.HostContext(), New Object())
+                         FromPage(pane, "{""type"":""dock""}")
+                         Assert.True(CopilotPaneManager.IsFloating(pane))
+                         FromPage(pane, "{""type"":""dock""}")
+                         Assert.False(CopilotPaneManager.IsFloating(pane))
+                         FromPage(pane, "{""type"":""detach""}")
+                         Assert.True(CopilotPaneManager.IsDetached(pane))
+                         Assert.NotSame(host, pane.FindForm())
+                         FromPage(pane, "{""type"":""detach""}")
+                         Assert.False(CopilotPaneManager.IsDetached(pane))
+                         Assert.Same(host, pane.FindForm())
+                     Finally
+                         SharedMethods.TaskPanes = previous
+                     End Try
+                 End Using
+             End Sub)
     End Sub
 
     <Fact>

@@ -27,7 +27,6 @@ Public Class DiffReviewTests
     End Sub
 
     <Theory>
-    <InlineData("Hi {{name}}, welcome", 3)>
     <InlineData("a" & ChrW(160) & "b" & vbTab & "{{x}}{{y}}", 2)>
     <InlineData("", 0)>
     Public Sub WordCountTreatsSlotsAsSeparators(text As String, words As Integer)

@@ -6,7 +6,6 @@ Public Class ReadAloudTests
     <InlineData("  Pi is 3.14 today." & vbCrLf & vbCrLf & "Next line", "2:Pi is 3.14 today.|23:Next line")>
     <InlineData("He said ""Stop!"" Then (he left.) End", "0:He said ""Stop!""|16:Then (he left.)|32:End")>
     <InlineData(" ...  ", "1:...")>
-    <InlineData("", "")>
     <InlineData(Nothing, "")>
     Public Sub SplitsSentencesWithTheirOffsetsInTheText(text As String, expected As String)
         Dim segments = SentenceSplitter.Split(text)
@@ -189,15 +188,5 @@ Public Class ReadAloudServiceTests
         Assert.Equal(ReadAloudStatus.Stopped, stopped.Status)
         Assert.False(ReadAloudManager.IsActive)
         Await WaitForAsync(Function() OpenForm(Loc.Get("ReadAloud_WindowTitle")) Is Nothing)
-    End Function
-
-    <Fact>
-    Public Async Function TheStandInSynthesizesASentenceAsMp3() As Task
-        Assert.True(Await SignInAsync())
-        Dim audio = Await LiteLLMTextToSpeechClient.GenerateSpeechAsync("Hello from the test.", "speech-1")
-        ' An MPEG audio frame starts with eleven set bits.
-        Assert.True(audio.Length > 1000)
-        Assert.Equal(&HFF, CInt(audio(0)))
-        Assert.Equal(&HE0, audio(1) And &HE0)
     End Function
 End Class

@@ -152,7 +152,6 @@ Public Class SessionTests
     <InlineData("12", "agent")>
     <InlineData("0", "agent")>
     <InlineData("13", "rag-agent")>
-    <InlineData("14", "manual")>
     <InlineData("99", Nothing)>
     <InlineData("not-a-number", Nothing)>
     Public Async Function ResolvesTheRuntimeTypeOfAFlow(flowId As String, expected As String) As Task

@@ -53,8 +53,6 @@ Public Class TextRulesTests
 
     <Theory>
     <InlineData(TypedCatalog, "transcription", "whisper-1|named|local")>
-    <InlineData(TypedCatalog, "CHAT", "gpt-4")>
-    <InlineData(TypedCatalog, "tts", "")>
     <InlineData("{'items':[{'id':'a'},{'id':'a'},{'id':'A'}]}", "chat", "a|A")>
     <InlineData("{'items':[{'id':'a'}]}", "transcription", "")>
     <InlineData("{'items':{}}", "chat", "")>

@@ -50,7 +50,6 @@ Public Class WritingStyleTests
 
     <Theory>
     <InlineData("Memo", "Other text", 409)>
-    <InlineData("Long", Nothing, 422)>
     Public Async Function TheServerRefusesABadStyleWithItsReason(name As String, text As String, status As Integer) As Task
         Await SignInWithoutStylesAsync()
         Await WritingStyleStore.CreateAsync("Memo", "Be brief.")

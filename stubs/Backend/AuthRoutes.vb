@@ -15,7 +15,6 @@ Public Class AuthRoutes
         routes.Add("POST", "/api/auth/saml/initiate", False, AddressOf SamlInitiate)
         routes.Add("GET", "/api/auth/saml/login", False, Sub(ctx) SamlPage(ctx, ""))
         routes.Add("POST", "/api/auth/saml/login", False, AddressOf SamlLogin)
-        routes.Add("GET", "/api/auth/saml/complete", False, Sub(ctx) Html(ctx, 200, "<p>Signed in.</p>"))
     End Sub
 
     ''' <summary>The user with this email and password, or Nothing.</summary>

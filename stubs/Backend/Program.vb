@@ -1,6 +1,6 @@
 ' Stand-in for the backend API (auth server, copilot API and LiteLLM proxy) that the library calls.
 ' An HttpListener on 127.0.0.1 with the port from the first argument; in-memory stores seeded from
-' seed.json (and seed.*.json) beside the program. Every class that implements IRouteGroup adds its routes at start.
+' seed.json beside the program. Every class that implements IRouteGroup adds its routes at start.
 Imports System.Reflection
 
 Public Module Program

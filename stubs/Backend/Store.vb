@@ -5,12 +5,9 @@ Public Module Store
     Public ReadOnly Gate As New Object()
     Private _nextId As Integer = 1000
 
-    ''' <summary>Reads seed.json and every seed.*.json beside it (one per area of the API) into one store.</summary>
+    ''' <summary>Reads seed.json beside the program into the store.</summary>
     Public Sub Load(folder As String)
-        Data = New JObject()
-        For Each seedFile In Directory.GetFiles(folder, "seed*.json").OrderBy(Function(f) f, StringComparer.Ordinal)
-            Data.Merge(JObject.Parse(File.ReadAllText(seedFile)))
-        Next
+        Data = JObject.Parse(File.ReadAllText(Path.Combine(folder, "seed.json")))
     End Sub
 
     ''' <summary>The collection of that name, created empty when the seed has none.</summary>

@@ -1,4 +1,4 @@
-' Stand-in token service of the backend API: JWT-shaped access tokens signed with a key made at start,
+' Stand-in token service of the backend API: JWT-shaped access tokens (for 900 seconds) signed with a key made at start,
 ' and refresh tokens kept in memory.
 Imports System.Security.Cryptography
 
@@ -6,20 +6,16 @@ Public Module Tokens
     Private ReadOnly Key As Byte() = Guid.NewGuid().ToByteArray()
     Private ReadOnly RefreshTokens As New Dictionary(Of String, String)(StringComparer.Ordinal)
 
-    ''' <summary>Seconds an access token lives: the seed's access_token_seconds, else 900.</summary>
-    Public AccessTokenSeconds As Integer = 900
-
     ''' <summary>A new access token and refresh token for the user, as the login answer.</summary>
     Public Function Issue(user As JObject) As JObject
         Dim refresh = Convert.ToBase64String(Guid.NewGuid().ToByteArray()).TrimEnd("="c).Replace("+", "-").Replace("/", "_")
         SyncLock RefreshTokens
             RefreshTokens(refresh) = user.Value(Of String)("id")
         End SyncLock
-        Dim seconds = If(Store.Data.Value(Of Integer?)("access_token_seconds"), AccessTokenSeconds)
         Dim payload As New JObject From {
             {"sub", user.Value(Of String)("id")}, {"email", user.Value(Of String)("email")},
             {"name", user.Value(Of String)("name")},
-            {"exp", DateTimeOffset.UtcNow.ToUnixTimeSeconds() + seconds}}
+            {"exp", DateTimeOffset.UtcNow.ToUnixTimeSeconds() + 900}}
         Dim body = B64(Encoding.UTF8.GetBytes("{""alg"":""HS256"",""typ"":""JWT""}")) & "." & B64(Encoding.UTF8.GetBytes(payload.ToString(Newtonsoft.Json.Formatting.None)))
         Return New JObject From {{"access_token", body & "." & Sign(body)}, {"refresh_token", refresh}, {"token_type", "bearer"}}
     End Function

@@ -1,20 +1,14 @@
 ' Stand-in for the Office task-pane API (Microsoft.Office.Tools / Microsoft.Office.Core) that the
 ' Office host hands to an add-in. Only the members the library calls. A pane shows its control docked
-' at the side of the host's window; floating is a position value only.
+' at the right of the host's window; floating is a position value only.
 Namespace Global.Microsoft.Office.Core
     Public Enum MsoCTPDockPosition
-        msoCTPDockPositionLeft = 0
-        msoCTPDockPositionTop = 1
         msoCTPDockPositionRight = 2
-        msoCTPDockPositionBottom = 3
         msoCTPDockPositionFloating = 4
     End Enum
 
     Public Enum MsoCTPDockPositionRestrict
         msoCTPDockPositionRestrictNone = 0
-        msoCTPDockPositionRestrictNoChange = 1
-        msoCTPDockPositionRestrictNoHorizontal = 2
-        msoCTPDockPositionRestrictNoVertical = 3
     End Enum
 End Namespace
 
@@ -56,12 +50,6 @@ Namespace Global.Microsoft.Office.Tools
             Set(value As Microsoft.Office.Core.MsoCTPDockPosition)
                 If _dock = value Then Return
                 _dock = value
-                Select Case value
-                    Case Microsoft.Office.Core.MsoCTPDockPosition.msoCTPDockPositionLeft : _frame.Dock = DockStyle.Left
-                    Case Microsoft.Office.Core.MsoCTPDockPosition.msoCTPDockPositionTop : _frame.Dock = DockStyle.Top
-                    Case Microsoft.Office.Core.MsoCTPDockPosition.msoCTPDockPositionBottom : _frame.Dock = DockStyle.Bottom
-                    Case Else : _frame.Dock = DockStyle.Right
-                End Select
                 RaiseEvent DockPositionChanged(Me, EventArgs.Empty)
             End Set
         End Property
@@ -114,11 +102,5 @@ Namespace Global.Microsoft.Office.Tools
             pane.Detach()
             Return True
         End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _panes.Count
-            End Get
-        End Property
     End Class
 End Namespace
