@@ -27,6 +27,21 @@ Public Class ChatPaneTests
         GetType(WebPaneHost).GetMethod("ReceiveMessage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pane, New Object() {json})
     End Sub
 
+    ''' <summary>Runs the test on the UI thread with the task panes of a host window of its own.</summary>
+    Private Shared Sub WithHostPanes(test As Action(Of Form))
+        OnUi(Sub()
+                 Using host As New Form()
+                     Dim previous = SharedMethods.TaskPanes
+                     SharedMethods.TaskPanes = New Microsoft.Office.Tools.CustomTaskPaneCollection(host)
+                     Try
+                         test(host)
+                     Finally
+                         SharedMethods.TaskPanes = previous
+                     End Try
+                 End Using
+             End Sub)
+    End Sub
+
     Private Shared Function Answers(session As ChatSession) As List(Of String)
         Return session.Messages.Where(Function(m) m.Role = ChatSession.AssistantRole).Select(Function(m) m.Content).ToList()
     End Function
@@ -213,22 +228,14 @@ Public Class ChatPaneTests
         Dim context As New HostExample.HostContext()
         Dim first As New Object()
         Dim second As New Object()
-        OnUi(Sub()
-                 Using host As New Form()
-                     Dim previous = SharedMethods.TaskPanes
-                     SharedMethods.TaskPanes = New Microsoft.Office.Tools.CustomTaskPaneCollection(host)
-                     Try
-                         Dim firstPane = CopilotPaneManager.Show(context, first)
-                         Dim secondPane = CopilotPaneManager.Show(context, second)
-                         Assert.Same(firstPane, CopilotPaneManager.Show(context, first))
-                         Assert.NotSame(firstPane, secondPane)
-                         Assert.Same(second, secondPane.HostWindow)
-                         Assert.Equal(2, Descendants(Of GeneralChatPaneControl)(host).Count)
-                     Finally
-                         SharedMethods.TaskPanes = previous
-                     End Try
-                 End Using
-             End Sub)
+        WithHostPanes(Sub(host)
+                          Dim firstPane = CopilotPaneManager.Show(context, first)
+                          Dim secondPane = CopilotPaneManager.Show(context, second)
+                          Assert.Same(firstPane, CopilotPaneManager.Show(context, first))
+                          Assert.NotSame(firstPane, secondPane)
+                          Assert.Same(second, secondPane.HostWindow)
+                          Assert.Equal(2, Descendants(Of GeneralChatPaneControl)(host).Count)
+                      End Sub)
         Assert.Same(SessionRegistry.GetChatSession(context, first), SessionRegistry.GetChatSession(context, first))
         Assert.NotSame(SessionRegistry.GetChatSession(context, first), SessionRegistry.GetChatSession(context, second))
     End Sub
@@ -248,27 +255,19 @@ Public Class ChatPaneTests
 
     <Fact>
     Public Sub ThePagesDockAndDetachFloatAndDetachThePaneAndASecondOnePutsItBack()
-        OnUi(Sub()
-                 Using host As New Form()
-                     Dim previous = SharedMethods.TaskPanes
-                     SharedMethods.TaskPanes = New Microsoft.Office.Tools.CustomTaskPaneCollection(host)
-                     Try
-                         Dim pane = CopilotPaneManager.Show(New HostExample.HostContext(), New Object())
-                         FromPage(pane, "{""type"":""dock""}")
-                         Assert.True(CopilotPaneManager.IsFloating(pane))
-                         FromPage(pane, "{""type"":""dock""}")
-                         Assert.False(CopilotPaneManager.IsFloating(pane))
-                         FromPage(pane, "{""type"":""detach""}")
-                         Assert.True(CopilotPaneManager.IsDetached(pane))
-                         Assert.NotSame(host, pane.FindForm())
-                         FromPage(pane, "{""type"":""detach""}")
-                         Assert.False(CopilotPaneManager.IsDetached(pane))
-                         Assert.Same(host, pane.FindForm())
-                     Finally
-                         SharedMethods.TaskPanes = previous
-                     End Try
-                 End Using
-             End Sub)
+        WithHostPanes(Sub(host)
+                          Dim pane = CopilotPaneManager.Show(New HostExample.HostContext(), New Object())
+                          FromPage(pane, "{""type"":""dock""}")
+                          Assert.True(CopilotPaneManager.IsFloating(pane))
+                          FromPage(pane, "{""type"":""dock""}")
+                          Assert.False(CopilotPaneManager.IsFloating(pane))
+                          FromPage(pane, "{""type"":""detach""}")
+                          Assert.True(CopilotPaneManager.IsDetached(pane))
+                          Assert.NotSame(host, pane.FindForm())
+                          FromPage(pane, "{""type"":""detach""}")
+                          Assert.False(CopilotPaneManager.IsDetached(pane))
+                          Assert.Same(host, pane.FindForm())
+                      End Sub)
     End Sub
 
     <Fact>
