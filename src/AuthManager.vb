@@ -70,7 +70,7 @@ Public Class AuthManager
 
     ''' <summary>Signs in with the stored refresh token; False when there is none or it is refused.</summary>
     Public Async Function AttemptSilentLoginAsync() As Task(Of Boolean)
-        If String.IsNullOrEmpty(_refreshToken) Then _refreshToken = _storage.LoadRefreshToken()
+        _refreshToken = If(_storage.LoadRefreshToken(), _refreshToken)
         If String.IsNullOrEmpty(_refreshToken) Then Return False
         Return Await RefreshAsync(Nothing)
     End Function
@@ -150,13 +150,14 @@ Public Class AuthManager
         End Using
     End Function
 
-    ' Trades the refresh token for a new pair. When another caller refreshed since staleToken was
-    ' used, its result counts. A refused refresh token is forgotten; a network failure is not.
+    ' Trades the refresh token for a new pair: the stored one, which whichever host of the user refreshed
+    ' last wrote, else the one in memory. When another caller refreshed since staleToken was used, its
+    ' result counts. A refused refresh token is forgotten; a network failure is not.
     Private Async Function RefreshAsync(staleToken As String) As Task(Of Boolean)
         Await _refreshGate.WaitAsync()
         Try
             If Not String.IsNullOrEmpty(_accessToken) AndAlso _accessToken <> staleToken Then Return True
-            If String.IsNullOrEmpty(_refreshToken) Then _refreshToken = _storage.LoadRefreshToken()
+            _refreshToken = If(_storage.LoadRefreshToken(), _refreshToken)
             If String.IsNullOrEmpty(_refreshToken) Then Return False
             Using request As New HttpRequestMessage(HttpMethod.Post, BaseUrl & "api/auth/refresh")
                 request.Content = New StringContent(New JObject From {{"refresh_token", _refreshToken}}.ToString(), Encoding.UTF8, "application/json")

@@ -95,6 +95,21 @@ Public Class SessionTests
     End Function
 
     <Fact>
+    Public Async Function AnotherHostsRefreshLeavesThisHostSignedIn() As Task
+        Assert.True(Await SignInAsync())
+        ' This host's token is refused; it keeps its refresh token, stored as well.
+        AppSession.Auth.SetDirectLoginToken("e30.e30.forged", New SecureTokenStorage().LoadRefreshToken())
+        ' Another host of the user signs in from the stored token, which the server trades for a new one.
+        Assert.True(Await New AuthManager(AppSession.Auth.BaseUrl).AttemptSilentLoginAsync())
+
+        Dim result = Await New LiteLLMProxyChatClient().CompleteAsync("", "still signed in")
+
+        Assert.Equal("still signed in", result.Text)
+        Assert.True(AppSession.Auth.IsAuthenticated)
+        Assert.NotNull(New SecureTokenStorage().LoadRefreshToken())
+    End Function
+
+    <Fact>
     Public Async Function ARefusedTokenWithoutARefreshTokenGivesTheRefusal() As Task
         Await SignOutAsync()
         AppSession.Auth.SetDirectLoginToken("e30.e30.forged", Nothing)
