@@ -89,7 +89,12 @@ Public Class AudioRecorderSession
             Dim fmt = New WaveFormat(16000, 16, 1)
             _waveWriter = New WaveFileWriter(_filePath, fmt)
 
-            If Not OpenWaveIn() Then Return False
+            If Not OpenWaveIn() Then
+                ' OpenWaveIn has reported why; the writer is closed and its empty WAV deleted.
+                CleanupRecorder()
+                TryDeleteCurrentFiles()
+                Return False
+            End If
 
             SetState(AudioRecorderState.Recording)
             _elapsedTimer.Start()
@@ -191,6 +196,9 @@ Public Class AudioRecorderSession
                 If durationMs < 0L Then durationMs = 0L
             End If
         Catch
+            ' Cancel ran during the wait above and cleared the id and path: there is no recording.
+            ResetState()
+            Return Nothing
         End Try
 
         ' CreatedAtUtc and the title use the time Start was called, not the time of stopping.
@@ -226,7 +234,8 @@ Public Class AudioRecorderSession
             ' OnMicData runs on the NAudio capture thread.
             AddHandler _waveIn.DataAvailable, AddressOf OnMicData
             AddHandler _waveIn.RecordingStopped, Sub(s As Object, args As StoppedEventArgs)
-                                                     ' Swallow here; StopAsync does its own full teardown.
+                                                     ' A device that failed is reported; StopAsync does its own full teardown.
+                                                     If args.Exception IsNot Nothing Then RaiseError_("Recording stopped: " & args.Exception.Message)
                                                  End Sub
             _waveIn.StartRecording()
             Return True
@@ -245,7 +254,7 @@ Public Class AudioRecorderSession
             End Try
         End If
         Dim rms = ComputeRms(e.Buffer, e.BytesRecorded)
-        RaiseEvent LevelChanged(Me, rms)
+        RaiseUi(Sub() RaiseEvent LevelChanged(Me, rms))
     End Sub
 
     Private Shared Function ComputeRms(buffer As Byte(), count As Integer) As Single

@@ -182,19 +182,22 @@ Public Module AudioRecordingRepository
     Private Sub WriteJsonAtomic(finalPath As String, json As String)
         SyncLock _ioLock
             ' Write the full text to a sibling .tmp file, then move it into place, so readers
-            ' never parse half-written JSON. The .tmp name does not match "*.json".
+            ' never parse half-written JSON. The .tmp name does not match "*.json". An existing
+            ' file is replaced in one step, so a failure keeps it; the failure reaches the caller.
             Dim tempPath = finalPath & ".tmp"
             Try
                 IO.File.WriteAllText(tempPath, json, New System.Text.UTF8Encoding(False))
                 If IO.File.Exists(finalPath) Then
-                    IO.File.Delete(finalPath)
+                    IO.File.Replace(tempPath, finalPath, Nothing)
+                Else
+                    IO.File.Move(tempPath, finalPath)
                 End If
-                IO.File.Move(tempPath, finalPath)
             Catch
                 Try
                     If IO.File.Exists(tempPath) Then IO.File.Delete(tempPath)
                 Catch
                 End Try
+                Throw
             End Try
         End SyncLock
     End Sub
@@ -281,7 +284,7 @@ Public Module AudioRecordingsWatcher
         SyncLock _gate
             If _debounce Is Nothing Then Return
             Try
-                ' Stop then Start restarts the 250 ms wait. A burst, such as the delete and rename
+                ' Stop then Start restarts the 250 ms wait. A burst, such as the write and rename
                 ' from one save, gives one notification 250 ms after the last event.
                 _debounce.Stop()
                 _debounce.Start()

@@ -123,7 +123,7 @@ Public NotInheritable Class ChatStreamReader
                 If Not String.IsNullOrEmpty(messageText) Then CanonicalText = messageText
                 TakeId(data("id"))
                 'a card in the partial state marks the turn as interrupted.
-                If String.Equals(data("properties")?("state")?.ToString(), "partial", StringComparison.Ordinal) Then
+                If String.Equals(TryCast(data("properties"), JObject)?("state")?.ToString(), "partial", StringComparison.Ordinal) Then
                     Interrupted = True
                 End If
             Case "sources"
@@ -151,16 +151,16 @@ Public NotInheritable Class ChatStreamReader
     End Function
 
     Private Sub ReadEnd(ByVal data As JObject)
-        ' Missing anywhere along this path means the end event contributes nothing.
-        Dim card = data.SelectToken("result.outputs[0].outputs[0].results.message.data")
+        ' Missing anywhere along this path, or a card that is not an object (null, a string, an
+        ' array), means the end event contributes nothing.
+        Dim card = TryCast(data.SelectToken("result.outputs[0].outputs[0].results.message.data"), JObject)
         If card Is Nothing Then Return
         TakeId(card("id"))
         Dim fullText = card("text")?.ToString()
         If Not String.IsNullOrEmpty(fullText) Then CanonicalText = fullText
-        ' TryCast gives Nothing for a non-object card, and the harvesters return early on Nothing.
-        HarvestSources(TryCast(card, JObject))
-        HarvestFiles(TryCast(card, JObject))
-        _park.ObserveEndMessage(TryCast(card, JObject))
+        HarvestSources(card)
+        HarvestFiles(card)
+        _park.ObserveEndMessage(card)
     End Sub
 
     Private Sub TakeId(ByVal token As JToken)

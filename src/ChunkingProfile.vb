@@ -172,7 +172,9 @@ Public Module HeadingSuggestions
 
         text = StripPair(text, """")
         text = StripPair(text, "'")
-        text = StripPair(text, ChrW(8220).ToString())
+        If text.Length > 2 AndAlso text.StartsWith(ChrW(8220).ToString(), StringComparison.Ordinal) AndAlso text.EndsWith(ChrW(8221).ToString(), StringComparison.Ordinal) Then
+            text = text.Substring(1, text.Length - 2).Trim()
+        End If
 
         If text.Length >= 2 Then
             If text.StartsWith(ChrW(8222).ToString(), StringComparison.Ordinal) AndAlso text.EndsWith(ChrW(8220).ToString(), StringComparison.Ordinal) Then

@@ -90,12 +90,14 @@ Public Module DictationManager
         Dim currentModel As String = ResolvePreferredModel(context, models)
         If String.IsNullOrWhiteSpace(currentModel) Then
             SharedMethods.ShowCustomMessageBox(Loc.Get("Transcription_ErrSelectModel"), dlgTitle, Nothing, " - execution continues meanwhile", False, Nothing, Nothing, False, BrandTheme.MessageSeverity.Warning)
+            CleanupAfterStop()
             Return
         End If
 
         Dim deviceIndex As Integer = ResolveDeviceIndex()
         If deviceIndex < 0 Then
             SharedMethods.ShowCustomMessageBox(Loc.Get("Transcription_ErrNoMic"), dlgTitle, Nothing, " - execution continues meanwhile", False, Nothing, Nothing, False, BrandTheme.MessageSeverity.Error)
+            CleanupAfterStop()
             Return
         End If
 

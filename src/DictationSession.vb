@@ -327,6 +327,8 @@ Public Class DictationSession
         Try : _waveIn?.Dispose() : Catch : End Try
         Try : _chunkWriter?.Dispose() : Catch : End Try
         Try : _chunkStream?.Dispose() : Catch : End Try
+        ' The durable WAV is closed (its header written) but not saved as a recording.
+        Try : _recordingWriter?.Dispose() : Catch : End Try
     End Sub
 
     ''' <summary>

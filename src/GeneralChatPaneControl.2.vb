@@ -34,8 +34,7 @@ Partial Public Class GeneralChatPaneControl
     ' Partial output may contain unbalanced tool commands; strip before UI/DB.
     Private Async Function AppendUnfinishedTurnAsync(answer As String, notice As String, rowId As String, forceManualPersistence As Boolean) As Task
         Dim filteredAnswer As String = If(_permitCommands, LLMEditCommands.StripCommands(answer), answer)
-        If String.IsNullOrEmpty(filteredAnswer) Then filteredAnswer = answer
-        ' A blank answer yields the notice alone. Otherwise trailing whitespace is trimmed and
+        ' A blank answer, or one that was only commands, yields the notice alone. Otherwise trailing whitespace is trimmed and
         ' a blank line separates the two, e.g. "Done.  " becomes "Done." followed by two
         ' newlines and the notice.
         Dim combined As String = If(String.IsNullOrWhiteSpace(filteredAnswer),

@@ -28,9 +28,9 @@ Public Class LiteLLMTranscriptionClient
             Dim durToken As JToken = parsed("duration")
             If durToken IsNot Nothing Then
                 Dim d As Double
-                ' Invariant culture keeps "12.5" parsing correctly on locales that use a comma as
-                ' the decimal separator.
-                If Double.TryParse(durToken.ToString(), NumberStyles.Float, CultureInfo.InvariantCulture, d) Then
+                ' The token is written and parsed in the invariant culture, so 12.5 stays "12.5" on
+                ' locales that use a comma as the decimal separator.
+                If Double.TryParse(Convert.ToString(durToken, CultureInfo.InvariantCulture), NumberStyles.Float, CultureInfo.InvariantCulture, d) Then
                     result.DurationSec = d
                 End If
             End If
@@ -66,7 +66,7 @@ Public Class LiteLLMTranscriptionClient
         Dim value = token(name)
         If value Is Nothing Then Return 0
         Dim d As Double
-        If Double.TryParse(value.ToString(), NumberStyles.Float, CultureInfo.InvariantCulture, d) Then
+        If Double.TryParse(Convert.ToString(value, CultureInfo.InvariantCulture), NumberStyles.Float, CultureInfo.InvariantCulture, d) Then
             Return d
         End If
         Return 0

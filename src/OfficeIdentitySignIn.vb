@@ -168,11 +168,26 @@ Public Module OfficeIdentitySignIn
     End Function
 
     Private Async Function AttemptWithMutexAsync(identity As OfficeIdentity, allowPrompt As Boolean) As Task(Of Boolean)
-        Using attemptMutex As New Mutex(False, AttemptMutexName)
+        Using attemptMutex As New Mutex(False, AttemptMutexName), attemptDone As New ManualResetEventSlim()
             Dim outcome = CrossProcessLockOutcome.NotAttempted
+            ' A mutex is released only by the thread that took it, and the awaits below may resume
+            ' on another. So a thread of its own takes it, holds it until the attempt is done and
+            ' then releases it.
+            Dim taken As New TaskCompletionSource(Of CrossProcessLockOutcome)(TaskCreationOptions.RunContinuationsAsynchronously)
+            Dim holder As New Thread(Sub()
+                                         Dim held = CrossProcessLock.Wait(attemptMutex, TimeSpan.FromSeconds(30))
+                                         taken.SetResult(held)
+                                         If Not CrossProcessLock.IsHeld(held) Then Return
+                                         attemptDone.Wait()
+                                         Try
+                                             attemptMutex.ReleaseMutex()
+                                         Catch
+                                         End Try
+                                     End Sub) With {.IsBackground = True}
             Try
                 ' Single-flight: another Copilot may already be running the cascade.
-                outcome = Await Task.Run(Function() CrossProcessLock.Wait(attemptMutex, TimeSpan.FromSeconds(30)))
+                holder.Start()
+                outcome = Await taken.Task
                 If Not CrossProcessLock.IsHeld(outcome) Then
                     ' AC-3: unverifiable contention declined, never assumed won.
                     Return False
@@ -186,12 +201,10 @@ Public Module OfficeIdentitySignIn
 
                 Return Await RunSamlAsync(identity, allowPrompt)
             Finally
-                ' Release only when actually held.
+                ' Release only when actually held: the holder releases it, before the handle is closed.
                 If CrossProcessLock.IsHeld(outcome) Then
-                    Try
-                        attemptMutex.ReleaseMutex()
-                    Catch
-                    End Try
+                    attemptDone.Set()
+                    holder.Join()
                 End If
             End Try
         End Using

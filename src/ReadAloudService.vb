@@ -48,9 +48,9 @@ Public NotInheritable Class ReadAloudService
         End If
 
         Try
-            ' Sign-in failure or cancellation surfaces as an exception handled by the Catch
-            ' blocks below.
-            Await AppSession.EnsureAuthenticatedAsync(True).ConfigureAwait(False)
+            ' A sign-in that was declined or cancelled ends here as a cancellation, and one that
+            ' failed with an exception, through the Catch blocks below.
+            If Not Await AppSession.EnsureAuthenticatedAsync(True).ConfigureAwait(False) Then Throw New OperationCanceledException()
 
             Dim model = ResolveTextToSpeechModel(context)
             If String.IsNullOrWhiteSpace(model) Then

@@ -353,9 +353,10 @@ Public NotInheritable Class TextToSpeechPlaybackService
     Public Shared Async Function StartAsync(text As String, model As String,
                                             Optional voice As String = "") As Task(Of ReadAloudProgress)
         Dim segments = SentenceSplitter.Split(text)
-        ' Empty text raises and returns Finished with sentence index -1. It registers no session
-        ' and leaves the remembered text for RestartAsync unchanged.
+        ' Empty text stops any previous session, then raises and returns Finished with sentence
+        ' index -1. It registers no session and leaves the remembered text for RestartAsync unchanged.
         If segments Is Nothing OrElse segments.Count = 0 Then
+            [Stop]()
             Dim finished As New ReadAloudProgress(ReadAloudState.Finished, -1, 0, "", 0, 0, TimeSpan.Zero, Nothing)
             Raise(finished)
             Return finished

@@ -152,7 +152,11 @@ Public Class TranscriptionPaneControl
     Private Sub RenameSelected()
         Dim rec = SelectedRecording
         If rec Is Nothing Then Return
-        AudioRecordingRepository.Rename(rec.Id, _title.Text.Trim())
+        Try
+            AudioRecordingRepository.Rename(rec.Id, _title.Text.Trim())
+        Catch ex As Exception
+            _status.Text = String.Format(Loc.Get("Audio_ErrSaveFailed"), ex.Message)
+        End Try
         ReloadRecordings()
     End Sub
 
@@ -169,8 +173,12 @@ Public Class TranscriptionPaneControl
     ''' <summary>A transcript edited by hand is kept with its recording.</summary>
     Private Sub SaveEditedTranscript()
         If _shown Is Nothing OrElse _transcript.Text = If(_shown.Transcription, "") Then Return
-        _shown.Transcription = _transcript.Text
-        AudioRecordingRepository.UpdateTranscription(_shown.Id, _transcript.Text)
+        Try
+            AudioRecordingRepository.UpdateTranscription(_shown.Id, _transcript.Text)
+            _shown.Transcription = _transcript.Text
+        Catch ex As Exception
+            _status.Text = String.Format(Loc.Get("Audio_ErrSaveFailed"), ex.Message)
+        End Try
     End Sub
 
     Private Sub InsertTranscript()

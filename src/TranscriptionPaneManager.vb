@@ -26,8 +26,9 @@ Friend Class LegacyTranscriptionPaneManager
                     Return
                 End If
             Catch
-                ' The pane's backing object is gone, so the references are dropped and the
-                ' next EnsurePane creates a new pane.
+                ' The pane's backing object is gone, so it is removed, its control disposed and
+                ' the references dropped; the next EnsurePane creates a new pane.
+                DisposePane()
                 _pane = Nothing
                 _control = Nothing
             End Try
@@ -116,6 +117,12 @@ Friend Class LegacyTranscriptionPaneManager
         End Get
     End Property
 
+    ''' <summary>Removes the cached pane from the host's collection and disposes its control.</summary>
+    Private Shared Sub DisposePane()
+        Try : SharedMethods.TaskPanes?.Remove(_pane) : Catch : End Try
+        Try : _control?.Dispose() : Catch : End Try
+    End Sub
+
     Private Shared Sub EnsurePane(context As [SharedContext].ISharedContext)
         If SharedMethods.TaskPanes Is Nothing Then Return
 
@@ -125,6 +132,7 @@ Friend Class LegacyTranscriptionPaneManager
                 ' cached references are cleared so that a new pane is created below.
                 Dim dummy = _pane.Visible
             Catch
+                DisposePane()
                 _pane = Nothing
                 _control = Nothing
             End Try
@@ -317,6 +325,7 @@ Public Class TranscriptionPaneManager
                 Return entry
             Catch
                 _entries.Remove(entry)
+                DisposeEntry(entry)
             End Try
         End If
 

@@ -128,9 +128,20 @@ Public Class AudioTranscriptionTests
     Public Async Function ARecordingIsTranscribedAndKeepsItsTextAndSegments() As Task
         Assert.True(Await SignInAsync())
         Dim rec = AudioRecordingRepositoryTests.SaveRecording(0, SpeechWav("hello world. open the window please."))
-        Dim result = Await AudioTranscriptionService.TranscribeWithSegmentsAsync(rec, New HostExample.HostContext With {.INI_LiteLLMTranscriptionModel = "transcribe-1"})
+        ' On a machine whose culture writes a decimal comma, the times are read all the same.
+        Dim culture = Globalization.CultureInfo.CurrentCulture
+        Globalization.CultureInfo.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = Globalization.CultureInfo.CurrentCulture
+        Dim result As TranscriptionResult
+        Try
+            result = Await AudioTranscriptionService.TranscribeWithSegmentsAsync(rec, New HostExample.HostContext With {.INI_LiteLLMTranscriptionModel = "transcribe-1"})
+        Finally
+            Globalization.CultureInfo.CurrentCulture = culture
+            Globalization.CultureInfo.DefaultThreadCurrentCulture = Nothing
+        End Try
         Assert.False(String.IsNullOrWhiteSpace(result.Text))
         Assert.NotEmpty(result.Segments)
+        Assert.True(result.DurationSec > 0)
         Assert.True(result.Segments(0).EndSec > result.Segments(0).StartSec)
         Dim stored = AudioRecordingRepository.GetById(rec.Id)
         Assert.Equal(result.Text, stored.Transcription)

@@ -124,15 +124,16 @@ Public Class ChatPaneTests
     End Sub
 
     <Theory>
-    <InlineData("#cut", "Chat_StreamInterrupted")>
-    <InlineData("#cancel", "Chat_GenerationStopped")>
-    <InlineData("#error quota used up", "Chat_StreamFailed")>
-    Public Sub UnfinishedTurnKeepsPartialAnswerWithNotice(directive As String, noticeKey As String)
+    <InlineData("one two three four", "#cut", "Chat_StreamInterrupted", "one two")>
+    <InlineData("one two three four", "#cancel", "Chat_GenerationStopped", "one two")>
+    <InlineData("one two three four", "#error quota used up", "Chat_StreamFailed", "one two")>
+    <InlineData("[cmd:replace]one two three four[/cmd]", "#cut", "Chat_StreamInterrupted", "")>
+    Public Sub UnfinishedTurnKeepsPartialAnswerWithNotice(message As String, directive As String, noticeKey As String, kept As String)
         WithPane(
             Async Function(pane, session)
-                Await SendAsync(pane, "one two three four" & vbLf & directive)
+                Await SendAsync(pane, message & vbLf & directive)
                 Dim notice = String.Format(Loc.Get(noticeKey), "quota used up")
-                Assert.Equal({"one two" & Environment.NewLine & Environment.NewLine & notice}, Answers(session))
+                Assert.Equal({If(kept = "", notice, kept & Environment.NewLine & Environment.NewLine & notice)}, Answers(session))
                 Assert.Contains(Await StoredAsync(session), Function(m) m.Value(Of String)("text") = Answers(session)(0))
             End Function)
     End Sub

@@ -32,6 +32,7 @@ Public Class ChatStreamTests
     <InlineData("{'event':'token','data':{'chunk':'a','id':'t1'}}|{'event':'add_message','data':{'sender':'Machine','text':'','id':''}}", "a", "t1")>
     <InlineData("{'event':'add_message','data':{'sender':'Machine','text':'Old'}}|{'event':'token','data':{'chunk':'a'}}|end {'id':'e1','text':'Done'}", "Done", "e1")>
     <InlineData("{'event':'token','data':{'chunk':''}}|{'event':'cancelled','data':{'turn_id':'c1'}}", "", "c1")>
+    <InlineData("{'event':'token','data':{'chunk':'a','id':'t1'}}|end null|end ['x']|{'event':'add_message','data':{'sender':'Machine','text':'M','properties':null}}", "M", "t1")>
     Public Sub TheMachinesFullTextAndTheLastIdWin(transcript As String, text As String, rowId As String)
         Dim reader = Read(transcript)
         Assert.Equal(text, reader.Text)

@@ -57,8 +57,6 @@ Public Class OfficeIdentityTests
         End Try
     End Sub
 
-    ' One attempt per process only: the attempt's mutex is released on another thread than took it
-    ' (OfficeIdentitySignIn), so a second attempt waits until that pool thread ends.
     <Fact>
     Public Async Function AnAddressUnknownToTheAuthServerEndsTheAttemptAndIsKept() As Task
         Const address As String = "someone@unknown.test"
@@ -70,6 +68,17 @@ Public Class OfficeIdentityTests
         Try
             Assert.False(Await OfficeIdentitySignIn.TryAsync(False))
             Assert.Equal(address, OfficeIdentitySignIn.LastRejectedAddress)
+            ' The attempt's lock is free again: another process (here a thread of its own) takes it at once.
+            Dim taken = False
+            Dim other As New Thread(Sub()
+                                        Using lock As New Mutex(False, "Local\SyravioCopilotOfficeIdentityLock")
+                                            taken = lock.WaitOne(0)
+                                            If taken Then lock.ReleaseMutex()
+                                        End Using
+                                    End Sub)
+            other.Start()
+            other.Join()
+            Assert.True(taken)
         Finally
             OfficeIdentitySignIn.RegisterHostProbe(OfficeIdentitySource.None, Nothing)
             AppSession.OfficePluginService = ""

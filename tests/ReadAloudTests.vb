@@ -148,14 +148,13 @@ Public Class ReadAloudServiceTests
     End Sub
 
     <Fact>
-    Public Async Function ToggleWithoutATextToSpeechModelReportsNoModel() As Task
-        ' Signed out, the models are forgotten; the sign-in dialog is closed unanswered.
+    Public Async Function ToggleStopsAtTheSignInThatWasClosedUnanswered() As Task
         Await SignOutAsync()
         Dim closer = AnswerDialog(Of LoginForm)(Sub(login) login.Invoke(New Action(AddressOf login.Close)))
         Try
             Dim result = Toggle(New HostExample.HostContext(), "Read this.")
-            Assert.Equal(ReadAloudStatus.NoModel, result.Status)
-            Assert.Equal(Loc.Get("ReadAloud_NoModel"), result.Message)
+            Assert.Equal(ReadAloudStatus.Stopped, result.Status)
+            Assert.Equal(Loc.Get("ReadAloud_StatusFinished"), result.Message)
             Assert.False(ReadAloudManager.IsActive)
             Await closer
         Finally

@@ -25,7 +25,7 @@ Public Class TextRulesTests
     <InlineData("Formal:\n1. **First**\n- Second.\nEmpty:\nCasual:\n* Third", "Formal=[First|Second];Casual=[Third]")>
     <InlineData("1. Overview:\n2) Details\n100. Not a list item", "=[Overview:|Details]")>
     <InlineData("Just one title\n\n### Another one.", "=[Just one title|Another one]")>
-    <InlineData("- " & ChrW(8222) & "Zitat" & ChrW(8220) & "\n- 'Quoted'\n- Wait...\n- __x__", "=[Zitat|Quoted|Wait...|x]")>
+    <InlineData("- " & ChrW(8222) & "Zitat" & ChrW(8220) & "\n- " & ChrW(8220) & "Curly" & ChrW(8221) & "\n- 'Quoted'\n- Wait...\n- __x__", "=[Zitat|Curly|Quoted|Wait...|x]")>
     Public Sub TitleSuggestionsAreGroupedAndCleaned(reply As String, expected As String)
         Dim groups = HeadingSuggestions.ParseTitles(reply.Replace("\n", vbLf))
         Assert.Equal(expected, String.Join(";", groups.Select(Function(g) $"{g.Category}=[{String.Join("|", g.Titles)}]")))
