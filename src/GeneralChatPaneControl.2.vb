@@ -34,9 +34,9 @@ Partial Public Class GeneralChatPaneControl
     ' Partial output may contain unbalanced tool commands; strip before UI/DB.
     Private Async Function AppendUnfinishedTurnAsync(answer As String, notice As String, rowId As String, forceManualPersistence As Boolean) As Task
         Dim filteredAnswer As String = If(_permitCommands, LLMEditCommands.StripCommands(answer), answer)
-        ' A blank answer, or one that was only commands, yields the notice alone. Otherwise trailing whitespace is trimmed and
-        ' a blank line separates the two, e.g. "Done.  " becomes "Done." followed by two
-        ' newlines and the notice.
+        ' A blank answer, or one that was only commands, yields the notice alone. Otherwise
+        ' trailing whitespace is trimmed and a blank line separates the two, e.g. "Done.  "
+        ' becomes "Done." followed by two newlines and the notice.
         Dim combined As String = If(String.IsNullOrWhiteSpace(filteredAnswer),
                                     notice,
                                     filteredAnswer.TrimEnd() & Environment.NewLine & Environment.NewLine & notice)

@@ -76,6 +76,7 @@ Friend Class LegacyTranscriptionPaneManager
                     _pane.Visible = False
                 End If
             Catch
+                DisposePane()
                 _pane = Nothing
                 _control = Nothing
             End Try
@@ -128,8 +129,9 @@ Friend Class LegacyTranscriptionPaneManager
 
         If _pane IsNot Nothing Then
             Try
-                ' Reading Visible probes whether the pane still exists. If it throws, both
-                ' cached references are cleared so that a new pane is created below.
+                ' Reading Visible probes whether the pane still exists. If it throws, the pane is
+                ' removed, its control disposed and both cached references are cleared so that a
+                ' new pane is created below.
                 Dim dummy = _pane.Visible
             Catch
                 DisposePane()
@@ -176,6 +178,7 @@ Friend Class LegacyTranscriptionPaneManager
                     _pane.Visible = True
                 End If
             Catch
+                DisposePane()
                 _pane = Nothing
                 _control = Nothing
             End Try
@@ -319,8 +322,8 @@ Public Class TranscriptionPaneManager
         If entry IsNot Nothing Then
             Try
                 ' Reading Visible probes whether the pane still exists. It throws once the
-                ' window behind it has closed, and then the stale entry is dropped and a new
-                ' one is built.
+                ' window behind it has closed, and then the stale entry is dropped (its pane
+                ' removed, its control disposed) and a new one is built.
                 Dim unused = entry.Pane.Visible
                 Return entry
             Catch
