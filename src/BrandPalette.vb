@@ -70,7 +70,7 @@ Public Module BrandPalette
     ''' order, so a field that copies another must stay below its source, or it reads an
     ''' uninitialized Color.
     ''' </summary>
-    Public ReadOnly BrandOnSecondaryDark As Color = Color.White ' §5: white ≥4.5:1
+    Public ReadOnly BrandOnSecondaryDark As Color = Color.White ' white ≥4.5:1
 
     ' ── Typographic role colors ───────────────────────────────────────────
     Public ReadOnly BrandPrimaryText As Color = Color.FromArgb(&HFFB27E00) ' brand yellow readable on white

@@ -12,18 +12,18 @@ Public Module OfficeIdentitySignIn
     Private _hostProbe As Func(Of String)
     Private ReadOnly _gate As New Object()
 
-    ' The Office-host category for the registered probe (AC-18). Used as the source label
+    ' The Office-host category for the registered probe. Used as the source label
     ' when an external caller supplies its own Office-host identifier provider.
     Private _hostProbeSource As OfficeIdentitySource = OfficeIdentitySource.None
 
     ' Cross-process lock so only one sign-in attempt runs at a time.
     Private Const AttemptMutexName As String = "Local\SyravioCopilotOfficeIdentityLock"
 
-    ' Diagnostic-only address aid: set when the server rejects a resolved identity (AC-4)
+    ' Diagnostic-only address aid: set when the server rejects a resolved identity
     ' so Login can explain a failure without printing raw error text. Never a control signal.
     Public Property LastRejectedAddress As String
 
-    ' Host-supplied Office-host probe (AC-18). An Office host that already computes the
+    ' Host-supplied Office-host probe. An Office host that already computes the
     ' Office address supplies it through this callback, and ResolveIdentity consults it
     ' first. When nothing is registered the chain starts with WindowsUpnProbe.
     Public Sub RegisterHostProbe(source As OfficeIdentitySource, probe As Func(Of String))
@@ -33,7 +33,7 @@ Public Module OfficeIdentitySignIn
         End SyncLock
     End Sub
 
-    ' AC-12: explicit sign-out is honored for the rest of the session.
+    ' Explicit sign-out is honored for the rest of the session.
     Public Sub NoteExplicitSignOut()
         SyncLock _gate
             _signedOutByUser = True
@@ -60,7 +60,7 @@ Public Module OfficeIdentitySignIn
         End Try
     End Function
 
-    ' AC-13: build the resolver's ordered chain. The host probe (when registered) runs
+    ' Builds the resolver's ordered chain. The host probe (when registered) runs
     ' first, then the Windows UPN probe, then the Office registry profile.
     Private Function ResolveIdentity() As OfficeIdentity
         Dim probes As New List(Of IIdentityProbe)()
@@ -98,7 +98,7 @@ Public Module OfficeIdentitySignIn
         End Try
     End Function
 
-    ' AC-7: confirm via the shared themed message box.
+    ' Confirms via the shared themed message box.
     Private Function AskUser(identity As OfficeIdentity) As Boolean
         Dim message = String.Format(Loc.Get("Login_OfficeIdentityConfirm"), identity.Email)
         ' Only a return value of 1 counts as Yes. Any other value counts as a decline.
@@ -126,7 +126,7 @@ Public Module OfficeIdentitySignIn
     ''' </summary>
     Public Async Function TryAsync(Optional allowPrompt As Boolean = True) As Task(Of Boolean)
         Try
-            ' Cheap in-memory pre-flight before any registry read (AC-14).
+            ' Cheap in-memory pre-flight before any registry read.
             Dim reason As AutoSsoReason
             ' The first pass passes OfficeIdentity.Unknown, so only the cheap in-memory gates are
             ' checked before ResolveIdentity reads anything.
@@ -145,7 +145,7 @@ Public Module OfficeIdentitySignIn
                     Return False
             End Select
 
-            ' Resolve the Office-host identity through the pluggable chain (AC-13).
+            ' Resolve the Office-host identity through the pluggable chain.
             Dim identity = ResolveIdentity()
             SyncLock _gate
                 ' The same gates are checked again with the resolved identity. A sign-out or
@@ -189,14 +189,14 @@ Public Module OfficeIdentitySignIn
                 holder.Start()
                 outcome = Await taken.Task
                 If Not CrossProcessLock.IsHeld(outcome) Then
-                    ' AC-3: unverifiable contention declined, never assumed won.
+                    ' Unverifiable contention declined, never assumed won.
                     Return False
                 End If
 
-                ' AC-1: a session already created elsewhere satisfies the attempt.
+                ' A session already created elsewhere satisfies the attempt.
                 If AppSession.Auth.IsAuthenticated Then Return True
 
-                ' AC-2: try the silent login first; otherwise run the SAML cascade.
+                ' Try the silent login first; otherwise run the SAML cascade.
                 If Await AppSession.Auth.AttemptSilentLoginAsync() Then Return True
 
                 Return Await RunSamlAsync(identity, allowPrompt)
@@ -212,7 +212,7 @@ Public Module OfficeIdentitySignIn
 
     ' The cascade for a resolved address: a server rejection fails fast. Without prior
     ' consent, or when the headless sign-in needs interaction, only a deliberate sign-in
-    ' (allowPrompt True) goes on to the interactive steps (AC-7, AC-10).
+    ' (allowPrompt True) goes on to the interactive steps.
     Private Async Function RunSamlAsync(identity As OfficeIdentity, allowPrompt As Boolean) As Task(Of Boolean)
         Dim options = Await AppSession.Auth.GetSsoOptionsAsync(identity.Email)
         Dim companyId As Integer? = If(options IsNot Nothing, options.CompanyId, CType(Nothing, Integer?))
@@ -220,7 +220,7 @@ Public Module OfficeIdentitySignIn
         Dim reason = AutoSsoDecision.AfterOptions(companyId, hasSaml)
 
         If Not AutoSsoDecision.ShouldAttempt(reason) Then
-            ' AC-4/AC-14: the server rejected the resolved address.
+            ' The server rejected the resolved address.
             Log(reason, identity)
             ' The failure flag stays set until NoteExplicitSignIn clears it, so startup attempts
             ' stop for the rest of the session.
@@ -231,7 +231,7 @@ Public Module OfficeIdentitySignIn
             Return False
         End If
 
-        ' AC-7: one-time per-address confirmation, asked only for a deliberate sign-in.
+        ' One-time per-address confirmation, asked only for a deliberate sign-in.
         If Not OfficeIdentityConsent.IsConfirmed(identity.Email) Then
             ' This returns without MarkFailed, so a later deliberate sign-in can still ask for
             ' consent.
@@ -247,7 +247,7 @@ Public Module OfficeIdentitySignIn
             OfficeIdentityConsent.Confirm(identity.Email)
         End If
 
-        ' AC-10/AC-25: headless sign-in for the resolved address first.
+        ' Headless sign-in for the resolved address first.
         Dim samlUrl = Await AppSession.Auth.InitiateSamlAsync(companyId.Value, identity.Email)
         Dim baseUrl = AppSession.Auth.BaseUrl
         Dim allowlist = AuthServerAllowlist()
@@ -261,7 +261,7 @@ Public Module OfficeIdentitySignIn
             ' A definitive headless rejection is terminal. When interaction is needed, no failure
             ' is recorded, so the interactive step or a later deliberate attempt can still run.
             If Not loginForm.NeedsInteraction Then
-                ' AC-26: headless device-SSO rejected definitively -> terminal.
+                ' Headless device-SSO rejected definitively -> terminal.
                 MarkFailed()
                 Return False
             End If
@@ -273,7 +273,7 @@ Public Module OfficeIdentitySignIn
         Return Await ShowInteractiveAsync(identity, companyId.Value, baseUrl, allowlist)
     End Function
 
-    ''' <summary>Interactive fallback (AC-10, AC-11, AC-25).</summary>
+    ''' <summary>Interactive fallback.</summary>
     Private Async Function ShowInteractiveAsync(identity As OfficeIdentity,
                                                 companyId As Integer,
                                                 baseUrl As String, allowlist As String) As Task(Of Boolean)
