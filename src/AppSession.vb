@@ -453,8 +453,8 @@ Public Module AppSession
         Dim numericFlowId As Integer
         If Not Integer.TryParse(flowIdStr, numericFlowId) Then Return Nothing
 
-        ' Fast path: 0 == the currently active default flow.
-        If GeneralChatFlow IsNot Nothing AndAlso numericFlowId = 0 Then
+        ' Fast path: the reserved flow id is the currently active default flow.
+        If GeneralChatFlow IsNot Nothing AndAlso numericFlowId = GeneralChatFlowDto.FlutterSessionFlowId Then
             Return GeneralChatFlow.RuntimeType
         End If
 

@@ -120,9 +120,8 @@ Public Module BrandTheme
     ' and the window centers on the height it designed.
     Public ReadOnly Property ButtonRowHeight As Integer
         Get
-            ' 44 is EdgePad above plus EdgePad below the button. Keep the two in step if
-            ' EdgePad changes.
-            Return BrandButtonHeight + 44
+            ' EdgePad above plus EdgePad below the button.
+            Return BrandButtonHeight + EdgePad * 2
         End Get
     End Property
 

@@ -41,7 +41,7 @@ Public NotInheritable Class ChatStreamSource
         For Each line In lines
             ' Lines are joined with LF only, and names are not escaped. For example, heading
             ' Nothing with sources A and B gives "**Sources**", "- A", "- B" on three lines.
-            sb.Append(ChrW(10)).Append("- ").Append(line)
+            sb.Append(vbLf).Append("- ").Append(line)
         Next
         Return sb.ToString()
     End Function

@@ -104,7 +104,7 @@ Public Class DictationSession
             Try
                 AudioRecordingRepository.EnsureFolder()
                 _recordingPath = AudioRecordingRepository.GetWavPath(_recordingId)
-                _recordingWriter = New WaveFileWriter(_recordingPath, New WaveFormat(SampleRate, Bits, 1))
+                _recordingWriter = New WaveFileWriter(_recordingPath, New WaveFormat(SampleRate, Bits, Channels))
                 _recordingBytes = 0
                 _recordingStartedUtc = DateTime.UtcNow
                 _transcriptBuilder = New StringBuilder()

@@ -142,7 +142,7 @@ Public Module HeadingSuggestions
         ' A fenced reply loses its first line, which holds the fence and any language tag, and
         ' everything from the last fence on.
         If t.StartsWith("```", StringComparison.Ordinal) Then
-            Dim nl = t.IndexOfAny({ChrW(13), ChrW(10)})
+            Dim nl = t.IndexOfAny({ControlChars.Cr, ControlChars.Lf})
             If nl > 0 Then t = t.Substring(nl)
             Dim fence = t.LastIndexOf("```", StringComparison.Ordinal)
             If fence >= 0 Then t = t.Substring(0, fence)
@@ -202,7 +202,7 @@ Public Module HeadingSuggestions
 
     Private Function SplitLines(raw As String) As String()
         ' CRLF is replaced before a lone CR so that one break does not become two.
-        Return raw.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(New Char() {ChrW(10)})
+        Return raw.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(New Char() {ControlChars.Lf})
     End Function
 
     Private Function TryGetInt(item As Newtonsoft.Json.Linq.JObject, name As String, ByRef value As Integer) As Boolean

@@ -110,7 +110,7 @@ Public Class WritingStyleManagerForm
 
         _txtName.Location = New Point(editorX, fieldY)
         _txtName.Size = New Size(editorW, 24)
-        _txtName.MaxLength = 120
+        _txtName.MaxLength = WritingStyleContract.MaxStyleNameLength
         Controls.Add(_txtName)
 
         _lblDescription.Text = Loc.Get("WritingStyle_Lbl_Description")
@@ -136,7 +136,7 @@ Public Class WritingStyleManagerForm
         _txtText.Size = New Size(editorW, 176)
         _txtText.Multiline = True
         _txtText.ScrollBars = ScrollBars.Vertical
-        _txtText.MaxLength = 20000
+        _txtText.MaxLength = WritingStyleContract.MaxStyleTextLengthAccepted
         AddHandler _txtText.TextChanged, AddressOf OnStyleTextChanged
         Controls.Add(_txtText)
 
@@ -264,10 +264,11 @@ Public Class WritingStyleManagerForm
     End Sub
 
     Private Sub UpdateCharCount()
-        ' The 4000 limit only warns. At 4100 characters the label switches to the over-limit text
-        ' and error colour, but saving is not blocked. MaxLength 20000 is the hard cap in the box.
-        Dim overLimit As Boolean = _txtText.TextLength > 4000
-        _lblCharCount.Text = String.Format(Loc.Get(If(overLimit, "WritingStyle_CharCountOver", "WritingStyle_CharCount")), _txtText.TextLength, 4000)
+        ' MaxStyleTextLength only warns. Past it the label switches to the over-limit text and
+        ' error colour, but saving is not blocked. MaxLength (MaxStyleTextLengthAccepted) is the
+        ' hard cap in the box.
+        Dim overLimit As Boolean = _txtText.TextLength > WritingStyleContract.MaxStyleTextLength
+        _lblCharCount.Text = String.Format(Loc.Get(If(overLimit, "WritingStyle_CharCountOver", "WritingStyle_CharCount")), _txtText.TextLength, WritingStyleContract.MaxStyleTextLength)
         _lblCharCount.ForeColor = If(overLimit, BrandPalette.BrandError, BrandPalette.BrandTextMuted)
     End Sub
 

@@ -13,7 +13,7 @@ Public NotInheritable Class WritingStyleStore
 
     Private Shared _styles As New List(Of WritingStyleItem)()
     Private Shared _defaultStyleId As Integer?
-    Private Shared _styleLimit As Integer = 10
+    Private Shared _styleLimit As Integer = WritingStyleContract.DefaultMaxStylesPerUser
     Private Shared _loadedFromBackend As Boolean
     Private Shared _cacheApplied As Boolean
     Private Shared _importAttempted As Boolean
@@ -159,7 +159,7 @@ Public NotInheritable Class WritingStyleStore
         _loadedFromBackend = False
         _cacheApplied = False
         _importAttempted = False
-        _styleLimit = 10
+        _styleLimit = WritingStyleContract.DefaultMaxStylesPerUser
         WritingStyleCache.ClearUnlessOwnedBy(CurrentOwnerKey())
     End Sub
 
@@ -196,7 +196,7 @@ Public NotInheritable Class WritingStyleStore
     Public Shared Function MakeUniqueName(title As String, used As HashSet(Of String)) As String
         Dim baseName = (If(title, "")).Trim()
         If baseName.Length = 0 Then baseName = "Style"
-        If baseName.Length > 120 Then baseName = baseName.Substring(0, 120)
+        If baseName.Length > WritingStyleContract.MaxStyleNameLength Then baseName = baseName.Substring(0, WritingStyleContract.MaxStyleNameLength)
 
         ' Without a set, nothing is checked or recorded.
         If used Is Nothing Then Return baseName
@@ -206,10 +206,10 @@ Public NotInheritable Class WritingStyleStore
         While used.Contains(candidate)
             Dim suffix = $" ({counter.ToString(System.Globalization.CultureInfo.InvariantCulture)})"
             Dim cappedBase = baseName
-            If cappedBase.Length + suffix.Length > 120 Then
+            If cappedBase.Length + suffix.Length > WritingStyleContract.MaxStyleNameLength Then
                 ' For example, a 119-character base with the suffix " (2)" is cut to 116
                 ' characters, giving 120. Math.Max keeps at least one character.
-                cappedBase = cappedBase.Substring(0, Math.Max(1, 120 - suffix.Length))
+                cappedBase = cappedBase.Substring(0, Math.Max(1, WritingStyleContract.MaxStyleNameLength - suffix.Length))
             End If
             candidate = cappedBase & suffix
             counter += 1
