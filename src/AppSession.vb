@@ -430,8 +430,7 @@ Public Module AppSession
             ' The fetch runs before any assignment. If it throws, neither CurrentRuntimeConfig
             ' nor SelectedModel changes, so the two stay consistent. An empty or Nothing model
             ' does nothing.
-            Dim RuntimeConfig = Await CopilotApi.GetGeneralChatRuntimeAsync(model, sessionPartitionId)
-            CurrentRuntimeConfig = RuntimeConfig
+            CurrentRuntimeConfig = Await CopilotApi.GetGeneralChatRuntimeAsync(model, sessionPartitionId)
             SelectedModel = model
         End If
     End Function

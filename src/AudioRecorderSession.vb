@@ -192,7 +192,7 @@ Public Class AudioRecorderSession
             If durationMs <= 0L Then
                 ' Fallback from the file size. For example, 320,044 bytes gives (320,000 ×
                 ' 1000) \ 32,000 = 10,000 ms.
-                durationMs = CLng((fi.Length - 44L) * 1000L) \ 32000L
+                durationMs = (fi.Length - 44L) * 1000L \ 32000L
                 If durationMs < 0L Then durationMs = 0L
             End If
         Catch

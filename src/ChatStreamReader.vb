@@ -176,11 +176,11 @@ Public NotInheritable Class ChatStreamReader
         For Each item In items
             Dim source = TryCast(item, JObject)
             If source Is Nothing Then Continue For
-            Dim id As String = ((If(source("id")?.ToString(), "")).Trim())
-            Dim name As String = ((If(source("name")?.ToString(), "")).Trim())
+            Dim id As String = If(source("id")?.ToString(), "").Trim()
+            Dim name As String = If(source("name")?.ToString(), "").Trim()
             ' An entry with neither id nor name is dropped, but one of them alone is enough.
             If id.Length = 0 AndAlso name.Length = 0 Then Continue For
-            Dim sourceType As String = ((If(source("source_type")?.ToString(), "")).Trim())
+            Dim sourceType As String = If(source("source_type")?.ToString(), "").Trim()
             ' Dedup key of type, id and name. For example, type "doc", id "42" and name "Guide"
             ' give "doc:42:Guide". open_url is not part of the key, so a repeat keeps the first
             ' URL.
@@ -208,9 +208,9 @@ Public NotInheritable Class ChatStreamReader
 
     Private Sub TakeFile(ByVal descriptor As JObject)
         If descriptor Is Nothing Then Return
-        Dim id As String = ((If(descriptor("file_id")?.ToString(), "")).Trim())
+        Dim id As String = If(descriptor("file_id")?.ToString(), "").Trim()
         ' file_id takes precedence, and id is used only when file_id is missing or blank.
-        If id.Length = 0 Then id = ((If(descriptor("id")?.ToString(), "")).Trim())
+        If id.Length = 0 Then id = If(descriptor("id")?.ToString(), "").Trim()
         ' A descriptor with no usable id is ignored entirely.
         If id.Length = 0 Then Return
         Dim file As ChatStreamFile = Nothing
@@ -219,13 +219,13 @@ Public NotInheritable Class ChatStreamReader
             _filesById.Add(id, file)
             _files.Add(file)
         End If
-        Dim fileName As String = ((If(descriptor("filename")?.ToString(), "")).Trim())
-        If fileName.Length = 0 Then fileName = ((If(descriptor("name")?.ToString(), "")).Trim())
+        Dim fileName As String = If(descriptor("filename")?.ToString(), "").Trim()
+        If fileName.Length = 0 Then fileName = If(descriptor("name")?.ToString(), "").Trim()
         ' The first non-empty name sticks. filename is preferred over name within one descriptor.
         If fileName.Length > 0 AndAlso String.IsNullOrEmpty(file.FileName) Then file.FileName = fileName
-        Dim contentType As String = ((If(descriptor("content_type")?.ToString(), "")).Trim())
+        Dim contentType As String = If(descriptor("content_type")?.ToString(), "").Trim()
         If contentType.Length > 0 AndAlso String.IsNullOrEmpty(file.ContentType) Then file.ContentType = contentType
-        Dim downloadUrl As String = ((If(descriptor("download_url")?.ToString(), "")).Trim())
+        Dim downloadUrl As String = If(descriptor("download_url")?.ToString(), "").Trim()
         If downloadUrl.Length > 0 AndAlso String.IsNullOrEmpty(file.DownloadUrl) Then file.DownloadUrl = downloadUrl
         ' The size is set once. byte_size is preferred, and size is read only when byte_size gives
         ' nothing positive.

@@ -222,7 +222,7 @@ Public Class DictationSession
             _speechFrames += 1
         End If
 
-        Dim secs = _chunkBytes / CDbl(BytesPerSec)
+        Dim secs = _chunkBytes / BytesPerSec
         Dim flush As Boolean = False
 
         ' MaxChunkSec forces a cut even mid-speech. Otherwise a cut needs both MinChunkSec of

@@ -106,7 +106,7 @@ Public Class LiteLLMProxyChatClient
                     text = content.ToString()
                 ElseIf content.Type = JTokenType.Array Then
                     Dim builder As New StringBuilder()
-                    For Each item As JToken In CType(content, JArray)
+                    For Each item As JToken In content
                         Dim piece = TryCast(item, JObject)
                         If piece IsNot Nothing Then builder.Append(If(piece("text")?.ToString(), ""))
                     Next

@@ -215,7 +215,7 @@ Public Module OfficeIdentitySignIn
     ' (allowPrompt True) goes on to the interactive steps.
     Private Async Function RunSamlAsync(identity As OfficeIdentity, allowPrompt As Boolean) As Task(Of Boolean)
         Dim options = Await AppSession.Auth.GetSsoOptionsAsync(identity.Email)
-        Dim companyId As Integer? = If(options IsNot Nothing, options.CompanyId, CType(Nothing, Integer?))
+        Dim companyId As Integer? = If(options IsNot Nothing, options.CompanyId, Nothing)
         Dim hasSaml = options IsNot Nothing AndAlso options.HasSaml
         Dim reason = AutoSsoDecision.AfterOptions(companyId, hasSaml)
 

@@ -107,8 +107,7 @@ Public Class PromptsClient
             Boolean.TryParse(systemPromptRaw.ToString(), isSystemPrompt)
         End If
 
-        Dim item As PromptItem
-        item = New PromptItem With {
+        Return New PromptItem With {
             .Id = idVal,
             .Name = name,
             .Description = If(obj("description")?.ToString(), ""),
@@ -119,8 +118,6 @@ Public Class PromptsClient
             .IsChatInput = isChatInput,
             .IsSystemPrompt = isSystemPrompt
         }
-
-        Return item
     End Function
 
     Private Shared Function ParseFolder(obj As JObject) As PromptFolderItem
@@ -134,14 +131,11 @@ Public Class PromptsClient
         ' An unnamed folder is kept with an empty name.
         If String.IsNullOrEmpty(name) Then name = ""
 
-        Dim item As PromptFolderItem
-        item = New PromptFolderItem With {
+        Return New PromptFolderItem With {
             .Id = idVal,
             .Name = name,
             .Description = If(obj("description")?.ToString(), "")
         }
-
-        Return item
     End Function
 
     Public Async Function GetMyPromptsAsync(Optional search As String = Nothing, Optional folderId As Integer? = Nothing, Optional page As Integer = 1, Optional size As Integer = 100, Optional cancellationToken As Threading.CancellationToken = Nothing) As Task(Of List(Of PromptItem))
@@ -149,7 +143,7 @@ Public Class PromptsClient
         ' Failed authentication yields an empty list, not an exception.
         If Not Await AppSession.EnsureAuthenticatedAsync(True) Then Return result
 
-        Dim client = (AppSession.CopilotApiUrl.TrimEnd("/"c) & "/api/client")
+        Dim baseUrl = AppSession.CopilotApiUrl.TrimEnd("/"c) & "/api/client"
         Dim query = New StringBuilder()
         ' Only chat prompts are requested; page and size are sent as given without range checks.
         query.Append("?prompt_type=chat")
@@ -163,7 +157,7 @@ Public Class PromptsClient
             query.Append("&folder_id=").Append(folderId.Value.ToString(Globalization.CultureInfo.InvariantCulture))
         End If
 
-        Dim url = client & "/copilot/prompt/my-prompts" & query.ToString()
+        Dim url = baseUrl & "/copilot/prompt/my-prompts" & query.ToString()
         Using req = New HttpRequestMessage(HttpMethod.Get, url)
             req.Headers.Add("accept", "application/json")
             Using resp = Await AppSession.Auth.SendAuthenticatedRequestAsync(req, HttpCompletionOption.ResponseContentRead, cancellationToken, Nothing)
@@ -213,8 +207,8 @@ Public Class PromptsClient
         Dim result = New List(Of PromptFolderItem)()
         If Not Await AppSession.EnsureAuthenticatedAsync(True) Then Return result
 
-        Dim client = (AppSession.CopilotApiUrl.TrimEnd("/"c) & "/api/client")
-        Dim url = client & "/copilot/prompt/folders/folders"
+        Dim baseUrl = AppSession.CopilotApiUrl.TrimEnd("/"c) & "/api/client"
+        Dim url = baseUrl & "/copilot/prompt/folders/folders"
         Using req = New HttpRequestMessage(HttpMethod.Get, url)
             req.Headers.Add("accept", "application/json")
             Using resp = Await AppSession.Auth.SendAuthenticatedRequestAsync(req, HttpCompletionOption.ResponseContentRead, cancellationToken, Nothing)

@@ -371,13 +371,12 @@ Public NotInheritable Class TextToSpeechPlaybackService
             .ResumePlayback = AddressOf player.Resume
         }
 
-        Dim selectedModel As String = model
         ' A missing voice becomes an empty string.
-        Dim selectedVoice As String = (If(voice, "")).Trim()
+        Dim selectedVoice As String = If(voice, "").Trim()
         Dim pipeline As New SentencePlaybackPipeline(
             segments,
             Function(segment As SentenceSegment, token As CancellationToken) LiteLLMTextToSpeechClient.GenerateSpeechAsync(
-                segment.Text, selectedModel, selectedVoice, "mp3", token),
+                segment.Text, model, selectedVoice, "mp3", token),
             AddressOf player.PlayAsync,
             AddressOf Raise,
             options)
@@ -392,7 +391,7 @@ Public NotInheritable Class TextToSpeechPlaybackService
             _pipeline = pipeline
             _player = player
             _lastText = text
-            _lastModel = selectedModel
+            _lastModel = model
             _lastVoice = selectedVoice
         End SyncLock
 

@@ -194,7 +194,7 @@ Public NotInheritable Class WritingStyleStore
 
     ''' <summary>Returns a name not present in <paramref name="used"/>.</summary>
     Public Shared Function MakeUniqueName(title As String, used As HashSet(Of String)) As String
-        Dim baseName = (If(title, "")).Trim()
+        Dim baseName = If(title, "").Trim()
         If baseName.Length = 0 Then baseName = "Style"
         If baseName.Length > WritingStyleContract.MaxStyleNameLength Then baseName = baseName.Substring(0, WritingStyleContract.MaxStyleNameLength)
 
