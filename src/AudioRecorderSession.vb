@@ -69,7 +69,7 @@ Public Class AudioRecorderSession
     Public Function Start(deviceIndex As Integer) As Boolean
         If _state <> AudioRecorderState.Idle Then Return False
         If WaveInEvent.DeviceCount = 0 Then
-            RaiseError_("No microphone is available.")
+            RaiseError("No microphone is available.")
             Return False
         End If
         ' An out-of-range device index falls back to device 0 rather than failing.
@@ -104,7 +104,7 @@ Public Class AudioRecorderSession
             ' when the delete runs.
             CleanupRecorder()
             TryDeleteCurrentFiles()
-            RaiseError_("Could not start recording: " & ex.Message)
+            RaiseError("Could not start recording: " & ex.Message)
             Return False
         End Try
     End Function
@@ -186,7 +186,7 @@ Public Class AudioRecorderSession
             If Not fi.Exists OrElse fi.Length <= 44L Then
                 TryDeleteCurrentFiles()
                 ResetState()
-                RaiseError_("No audio was captured.")
+                RaiseError("No audio was captured.")
                 Return Nothing
             End If
             If durationMs <= 0L Then
@@ -215,7 +215,7 @@ Public Class AudioRecorderSession
         Try
             AudioRecordingRepository.Save(rec)
         Catch ex As Exception
-            RaiseError_(String.Format(Loc.Get("Audio_ErrSaveFailed"), ex.Message))
+            RaiseError(String.Format(Loc.Get("Audio_ErrSaveFailed"), ex.Message))
         End Try
 
         ResetState()
@@ -235,12 +235,12 @@ Public Class AudioRecorderSession
             AddHandler _waveIn.DataAvailable, AddressOf OnMicData
             AddHandler _waveIn.RecordingStopped, Sub(s As Object, args As StoppedEventArgs)
                                                      ' A device that failed is reported; StopAsync does its own full teardown.
-                                                     If args.Exception IsNot Nothing Then RaiseError_("Recording stopped: " & args.Exception.Message)
+                                                     If args.Exception IsNot Nothing Then RaiseError("Recording stopped: " & args.Exception.Message)
                                                  End Sub
             _waveIn.StartRecording()
             Return True
         Catch ex As Exception
-            RaiseError_("Could not open microphone: " & ex.Message)
+            RaiseError("Could not open microphone: " & ex.Message)
             Return False
         End Try
     End Function
@@ -322,7 +322,7 @@ Public Class AudioRecorderSession
         End Try
     End Sub
 
-    Private Sub RaiseError_(msg As String)
+    Private Sub RaiseError(msg As String)
         RaiseUi(Sub() RaiseEvent ErrorOccurred(Me, New AudioRecorderErrorEventArgs(msg)))
     End Sub
 

@@ -38,7 +38,7 @@ Public Module DictationManager
     ''' text.
     ''' </summary>
     Private ReadOnly NoopInsertCallback As Action(Of String) =
-        Sub(ignored__ As String)
+        Sub(ignored As String)
         End Sub
 
     ''' <summary>
@@ -259,8 +259,8 @@ Public Module DictationManager
 
     ' Stores the cadence as a preference for the rest of the session (and future
     ' dictations). Best-effort: a failed write never blocks the dictation.
-    Private Sub PersistCadence(step_ As DictationCadenceStep)
-        Dim token As String = DictationCadencePresets.ToToken(step_)
+    Private Sub PersistCadence(cadenceStep As DictationCadenceStep)
+        Dim token As String = DictationCadencePresets.ToToken(cadenceStep)
         Try
             ' The local preference is written only when a service id was resolved. The context
             ' value is updated independently.
@@ -284,7 +284,7 @@ Public Module DictationManager
         Dim cb = _insertCallback
         If cb Is Nothing Then Return
         Post(Sub()
-                 Try : cb(text) : Catch Ex As Exception : End Try
+                 Try : cb(text) : Catch ex As Exception : End Try
              End Sub)
     End Sub
 
@@ -313,7 +313,7 @@ Public Module DictationManager
             Try
                 ' Post is asynchronous. If posting throws, the action falls through to an inline
                 ' call below.
-                ctx.Post(Sub(state__ As Object) act(), Nothing)
+                ctx.Post(Sub(state As Object) act(), Nothing)
                 Return
             Catch
             End Try

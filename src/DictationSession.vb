@@ -372,17 +372,17 @@ Public Class DictationSession
         Public Overrides Sub Flush()
             _inner.Flush()
         End Sub
-        Public Overrides Function Read(b As Byte(), o As Integer, c As Integer) As Integer
-            Return _inner.Read(b, o, c)
+        Public Overrides Function Read(buffer As Byte(), offset As Integer, count As Integer) As Integer
+            Return _inner.Read(buffer, offset, count)
         End Function
-        Public Overrides Function Seek(o As Long, k As SeekOrigin) As Long
-            Return _inner.Seek(o, k)
+        Public Overrides Function Seek(offset As Long, origin As SeekOrigin) As Long
+            Return _inner.Seek(offset, origin)
         End Function
-        Public Overrides Sub SetLength(v As Long)
-            _inner.SetLength(v)
+        Public Overrides Sub SetLength(value As Long)
+            _inner.SetLength(value)
         End Sub
-        Public Overrides Sub Write(b As Byte(), o As Integer, c As Integer)
-            _inner.Write(b, o, c)
+        Public Overrides Sub Write(buffer As Byte(), offset As Integer, count As Integer)
+            _inner.Write(buffer, offset, count)
         End Sub
     End Class
 

@@ -78,17 +78,17 @@ Public NotInheritable Class LiteLLMTextToSpeechClient
             Using response = Await AppSession.Auth.SendAuthenticatedRequestAsync(req, HttpCompletionOption.ResponseContentRead, ct, Nothing).ConfigureAwait(False)
                 ' The body is read as bytes before the status check, so the same buffer serves as
                 ' audio on success and as error text on failure.
-                Dim response_bytes = Await response.Content.ReadAsByteArrayAsync().ConfigureAwait(False)
+                Dim responseBytes = Await response.Content.ReadAsByteArrayAsync().ConfigureAwait(False)
                 If Not response.IsSuccessStatusCode Then
                     Dim body As String = ""
                     Try
-                        body = Encoding.UTF8.GetString(response_bytes)
+                        body = Encoding.UTF8.GetString(responseBytes)
                     Catch
                     End Try
                     ' Gives, for example, "LiteLLM text-to-speech error 400: <message>".
                     Throw New Exception("LiteLLM text-to-speech error " & CInt(response.StatusCode).ToString() & ": " & ExtractErrorMessage(body))
                 End If
-                Return response_bytes
+                Return responseBytes
             End Using
         End Using
     End Function

@@ -64,7 +64,7 @@ Public Class SecureTokenStorage
             ' The file may be corrupted, tampered with, or accessed by a different user
             ClearToken()
             Return Nothing
-        Catch ex2 As IOException
+        Catch ex As IOException
             ' Handle potential IO errors while reading the file
             Return Nothing
         End Try
