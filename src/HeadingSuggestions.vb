@@ -172,9 +172,7 @@ Public Module HeadingSuggestions
 
         text = StripPair(text, """")
         text = StripPair(text, "'")
-        If text.Length > 2 AndAlso text.StartsWith(ChrW(8220).ToString(), StringComparison.Ordinal) AndAlso text.EndsWith(ChrW(8221).ToString(), StringComparison.Ordinal) Then
-            text = text.Substring(1, text.Length - 2).Trim()
-        End If
+        text = StripPair(text, ChrW(8220).ToString(), ChrW(8221).ToString())
 
         If text.Length >= 2 Then
             If text.StartsWith(ChrW(8222).ToString(), StringComparison.Ordinal) AndAlso text.EndsWith(ChrW(8220).ToString(), StringComparison.Ordinal) Then
@@ -192,12 +190,14 @@ Public Module HeadingSuggestions
         Return text
     End Function
 
-    Private Function StripPair(text As String, marker As String) As String
-        ' Strips only when the marker sits at both ends with text between, so "**" alone is kept.
-        If text.Length <= marker.Length * 2 Then Return text
+    Private Function StripPair(text As String, marker As String, Optional closingMarker As String = Nothing) As String
+        ' Strips only when the marker sits at the start and the closing marker (the same one when
+        ' none is given) at the end, with text between, so "**" alone is kept.
+        Dim closing = If(closingMarker, marker)
+        If text.Length <= marker.Length + closing.Length Then Return text
         If Not text.StartsWith(marker, StringComparison.Ordinal) Then Return text
-        If Not text.EndsWith(marker, StringComparison.Ordinal) Then Return text
-        Return text.Substring(marker.Length, text.Length - 2 * marker.Length).Trim()
+        If Not text.EndsWith(closing, StringComparison.Ordinal) Then Return text
+        Return text.Substring(marker.Length, text.Length - marker.Length - closing.Length).Trim()
     End Function
 
     Private Function SplitLines(raw As String) As String()

@@ -25,15 +25,7 @@ Public Class LiteLLMTranscriptionClient
             result.Text = If(parsed("text")?.ToString(), "")
             result.Language = If(parsed("language")?.ToString(), "")
 
-            Dim durToken As JToken = parsed("duration")
-            If durToken IsNot Nothing Then
-                Dim d As Double
-                ' The token is written and parsed in the invariant culture, so 12.5 stays "12.5" on
-                ' locales that use a comma as the decimal separator.
-                If Double.TryParse(Convert.ToString(durToken, CultureInfo.InvariantCulture), NumberStyles.Float, CultureInfo.InvariantCulture, d) Then
-                    result.DurationSec = d
-                End If
-            End If
+            result.DurationSec = ReadDouble(parsed, "duration")
 
             Dim segments = TryCast(parsed("segments"), JArray)
             If segments IsNot Nothing Then
@@ -62,6 +54,10 @@ Public Class LiteLLMTranscriptionClient
         Return result
     End Function
 
+    ''' <summary>
+    ''' The value is written and parsed in the invariant culture, so 12.5 stays "12.5" on locales
+    ''' that use a comma as the decimal separator. A missing or non-numeric value gives 0.
+    ''' </summary>
     Private Shared Function ReadDouble(token As JToken, name As String) As Double
         Dim value = token(name)
         If value Is Nothing Then Return 0
