@@ -29,8 +29,6 @@ Friend Class LegacyTranscriptionPaneManager
                 ' The pane's backing object is gone, so it is removed, its control disposed and
                 ' the references dropped; the next EnsurePane creates a new pane.
                 DisposePane()
-                _pane = Nothing
-                _control = Nothing
             End Try
         End If
 
@@ -77,8 +75,6 @@ Friend Class LegacyTranscriptionPaneManager
                 End If
             Catch
                 DisposePane()
-                _pane = Nothing
-                _control = Nothing
             End Try
         End If
     End Sub
@@ -118,10 +114,13 @@ Friend Class LegacyTranscriptionPaneManager
         End Get
     End Property
 
-    ''' <summary>Removes the cached pane from the host's collection and disposes its control.</summary>
+    ''' <summary>Removes the cached pane from the host's collection, disposes its control and drops
+    ''' both references.</summary>
     Private Shared Sub DisposePane()
         Try : SharedMethods.TaskPanes?.Remove(_pane) : Catch : End Try
         Try : _control?.Dispose() : Catch : End Try
+        _pane = Nothing
+        _control = Nothing
     End Sub
 
     Private Shared Sub EnsurePane(context As [SharedContext].ISharedContext)
@@ -135,8 +134,6 @@ Friend Class LegacyTranscriptionPaneManager
                 Dim dummy = _pane.Visible
             Catch
                 DisposePane()
-                _pane = Nothing
-                _control = Nothing
             End Try
         End If
 
@@ -179,8 +176,6 @@ Friend Class LegacyTranscriptionPaneManager
                 End If
             Catch
                 DisposePane()
-                _pane = Nothing
-                _control = Nothing
             End Try
         End If
     End Sub
