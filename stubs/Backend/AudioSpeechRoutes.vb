@@ -17,15 +17,15 @@ Public Class AudioSpeechRoutes
         Dim model = body.Value(Of String)("model")
         If Not Store.Collection("curated_models").OfType(Of JObject)().Any(
                 Function(m) m.Value(Of String)("type") = "tts" AndAlso m.Value(Of String)("id") = "litellm:" & model) Then
-            ctx.Json(400, New JObject From {{"detail", New JObject From {{"error", "Unknown text-to-speech model: " & model}}}})
+            Refuse(ctx, 400, "Unknown text-to-speech model: " & model)
             Return
         End If
         If String.IsNullOrWhiteSpace(text) Then
-            ctx.Json(400, New JObject From {{"detail", New JObject From {{"error", "input is required"}}}})
+            Refuse(ctx, 400, "input is required")
             Return
         End If
         If Not String.Equals(format, "mp3", StringComparison.OrdinalIgnoreCase) Then
-            ctx.Json(400, New JObject From {{"detail", New JObject From {{"error", "Unsupported response_format: " & format}}}})
+            Refuse(ctx, 400, "Unsupported response_format: " & format)
             Return
         End If
 
@@ -38,12 +38,17 @@ Public Class AudioSpeechRoutes
             Await RunAsync("lame", $"--quiet ""{wav}"" ""{mp3}""", Nothing)
             ctx.Bytes(200, "audio/mpeg", File.ReadAllBytes(mp3))
         Catch ex As InvalidOperationException
-            ctx.Json(500, New JObject From {{"detail", New JObject From {{"error", ex.Message}}}})
+            Refuse(ctx, 500, ex.Message)
         Finally
             File.Delete(wav)
             File.Delete(mp3)
         End Try
     End Function
+
+    ''' <summary>Answers with the status and the message as the speech route's detail.error.</summary>
+    Private Shared Sub Refuse(ctx As RequestContext, status As Integer, message As String)
+        ctx.Json(status, New JObject From {{"detail", New JObject From {{"error", message}}}})
+    End Sub
 
     ''' <summary>Runs a program to its end with the given standard input; a non-zero exit throws with its error output.</summary>
     Private Shared Async Function RunAsync(program As String, arguments As String, input As String) As Task
